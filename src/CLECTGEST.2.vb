@@ -52,7 +52,7 @@ Partial Public Class CLECTGEST
             '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
             'carica fatture 2/3
             '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
-            If Not oCldGest.GetVp2Vp3(strDittaCorrente, NTSCInt(dtrLipe("tb_lipeanno")), StrInizio, strFine, NTSCStr(dtrLipe("tb_lpmentri")), nTotVp2, nTotVp3, bIncludiArt15, True, False, dsVp2Vp3, , bVp2DtComiva, bVp3DtComiva) Then
+            If Not oCldGest.GetVp2Vp3(strDittaCorrente, NTSCInt(dtrLipe("tb_lipeanno")), StrInizio, strFine, NTSCStr(dtrLipe("tb_lpmentri")), nTotVp2, nTotVp3, bIncludiArt15, True, False, dsVp2Vp3, False, bVp2DtComiva, bVp3DtComiva) Then
                 Return False
             End If
 
@@ -65,7 +65,7 @@ Partial Public Class CLECTGEST
                 Next
             End If
 
-            If Not oCldGest.GetVp2Vp3(strDittaCorrente, NTSCInt(dtrLipe("tb_lipeanno")), StrInizio, strFine, NTSCStr(dtrLipe("tb_lpmentri")), nTotVp2, nTotVp3, bIncludiArt15, False, True, dsVp2Vp3, , bVp2DtComiva, bVp3DtComiva) Then
+            If Not oCldGest.GetVp2Vp3(strDittaCorrente, NTSCInt(dtrLipe("tb_lipeanno")), StrInizio, strFine, NTSCStr(dtrLipe("tb_lpmentri")), nTotVp2, nTotVp3, bIncludiArt15, False, True, dsVp2Vp3, False, bVp2DtComiva, bVp3DtComiva) Then
                 Return False
             End If
 

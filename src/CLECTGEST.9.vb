@@ -173,7 +173,7 @@ Partial Public Class CLECTGEST
 
             End If
 
-            If Not IO.Directory.Exists(strPercorsoFile) Then
+            If Not System.IO.Directory.Exists(strPercorsoFile) Then
 
                 ThrowRemoteEvent(New NTSEventArgs("", oApp.Tr(Me, 132658040696176846, "Attenzione! Il percorso in cui creare il file (|" & strPercorsoFile & "|)" &
                             vbCrLf & "è inesistente: generazione file non possibile!")))
@@ -185,9 +185,9 @@ Partial Public Class CLECTGEST
             ' Files go under <path>\Comunicazioni_IVA_Trimestrali\<company folder>\<ctt_annoimp>.
             ' Only the base path must already exist. CTTESTATE row 0 is required.
             Dim strPercorsoParticolare As String = strPercorsoFile & "\Comunicazioni_IVA_Trimestrali\" & ConvNomeCartella(strDittaCorrente) & "\" & NTSCInt(dsShared.Tables("CTTESTATE").Rows(0).Item("ctt_annoimp"))
-            If Not IO.Directory.Exists(strPercorsoParticolare) Then
+            If Not System.IO.Directory.Exists(strPercorsoParticolare) Then
 
-                IO.Directory.CreateDirectory(strPercorsoParticolare)
+                System.IO.Directory.CreateDirectory(strPercorsoParticolare)
 
             End If
 

@@ -14,21 +14,21 @@ Partial Class FRMCTAPRI
 	End Sub
 	'Required by the Windows Form Designer
 	Private components As System.ComponentModel.IContainer
-	Public WithEvents fmFill As SOLNONEXGroupBox
+	Public WithEvents fmFill As NTSGroupBox
 	'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.pnApri = New SytaVan.SOLNONEXPanel
-        Me.pnPulsanti = New SytaVan.SOLNONEXPanel
-        Me.cmdConferma = New SytaVan.SOLNONEXButton
-        Me.cmdAnnulla = New SytaVan.SOLNONEXButton
-        Me.pnFill = New SytaVan.SOLNONEXPanel
-        Me.lbProgr = New SytaVan.SOLNONEXLabel
-        Me.edAnno = New SytaVan.SOLNONEXTextBoxNum
-        Me.edProgr = New SytaVan.SOLNONEXTextBoxNum
-        Me.lbAnno = New SytaVan.SOLNONEXLabel
-        Me.fmFill = New SytaVan.SOLNONEXGroupBox
+        Me.pnApri = New SytaVan.NTSPanel
+        Me.pnPulsanti = New SytaVan.NTSPanel
+        Me.cmdConferma = New SytaVan.NTSButton
+        Me.cmdAnnulla = New SytaVan.NTSButton
+        Me.pnFill = New SytaVan.NTSPanel
+        Me.lbProgr = New SytaVan.NTSLabel
+        Me.edAnno = New SytaVan.NTSTextBoxNum
+        Me.edProgr = New SytaVan.NTSTextBoxNum
+        Me.lbAnno = New SytaVan.NTSLabel
+        Me.fmFill = New SytaVan.NTSGroupBox
         CType(Me.dttSmartArt, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pnApri, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.pnApri.SuspendLayout()
@@ -55,7 +55,7 @@ Partial Class FRMCTAPRI
         Me.pnApri.Location = New System.Drawing.Point(0, 0)
         Me.pnApri.Manager = Nothing
         Me.pnApri.Name = "pnApri"
-        Me.pnApri.SOLNONEXAutoScroll = False
+        Me.pnApri.NTSAutoScroll = False
         Me.pnApri.Size = New System.Drawing.Size(316, 60)
         Me.pnApri.TabIndex = 0
         '
@@ -71,7 +71,7 @@ Partial Class FRMCTAPRI
         Me.pnPulsanti.Location = New System.Drawing.Point(236, 0)
         Me.pnPulsanti.Manager = Nothing
         Me.pnPulsanti.Name = "pnPulsanti"
-        Me.pnPulsanti.SOLNONEXAutoScroll = False
+        Me.pnPulsanti.NTSAutoScroll = False
         Me.pnPulsanti.Size = New System.Drawing.Size(80, 59)
         Me.pnPulsanti.TabIndex = 7
         '
@@ -105,7 +105,7 @@ Partial Class FRMCTAPRI
         Me.pnFill.Location = New System.Drawing.Point(0, 0)
         Me.pnFill.Manager = Nothing
         Me.pnFill.Name = "pnFill"
-        Me.pnFill.SOLNONEXAutoScroll = False
+        Me.pnFill.NTSAutoScroll = False
         Me.pnFill.Size = New System.Drawing.Size(316, 60)
         Me.pnFill.TabIndex = 6
         '
@@ -114,7 +114,7 @@ Partial Class FRMCTAPRI
         Me.lbProgr.BackColor = System.Drawing.Color.Transparent
         Me.lbProgr.Location = New System.Drawing.Point(4, 4)
         Me.lbProgr.Name = "lbProgr"
-        Me.lbProgr.SOLNONEXBordeStyle = SytaVan.SOLNONEXLabel.SOLNONEXBorderStyle.MultiTech
+        Me.lbProgr.NTSBordeStyle = SytaVan.NTSLabel.NTSBorderStyle.MultiTech
         Me.lbProgr.Size = New System.Drawing.Size(92, 20)
         Me.lbProgr.TabIndex = 4
         Me.lbProgr.Text = "Elaborazione n°"
@@ -157,7 +157,7 @@ Partial Class FRMCTAPRI
         Me.lbAnno.BackColor = System.Drawing.Color.Transparent
         Me.lbAnno.Location = New System.Drawing.Point(4, 28)
         Me.lbAnno.Name = "lbAnno"
-        Me.lbAnno.SOLNONEXBordeStyle = SytaVan.SOLNONEXLabel.SOLNONEXBorderStyle.MultiTech
+        Me.lbAnno.NTSBordeStyle = SytaVan.NTSLabel.NTSBorderStyle.MultiTech
         Me.lbAnno.Size = New System.Drawing.Size(92, 20)
         Me.lbAnno.TabIndex = 5
         Me.lbAnno.Text = "Anno"
@@ -209,14 +209,14 @@ Partial Class FRMCTAPRI
         Me.ResumeLayout(False)
 
     End Sub
-    Public WithEvents pnApri As SytaVan.SOLNONEXPanel
-    Public WithEvents edProgr As SytaVan.SOLNONEXTextBoxNum
-    Public WithEvents lbProgr As SytaVan.SOLNONEXLabel
-    Public WithEvents cmdAnnulla As SytaVan.SOLNONEXButton
-    Public WithEvents cmdConferma As SytaVan.SOLNONEXButton
-    Public WithEvents edAnno As SytaVan.SOLNONEXTextBoxNum
-    Public WithEvents lbAnno As SytaVan.SOLNONEXLabel
-    Public WithEvents pnPulsanti As SytaVan.SOLNONEXPanel
-    Public WithEvents pnFill As SytaVan.SOLNONEXPanel
+    Public WithEvents pnApri As SytaVan.NTSPanel
+    Public WithEvents edProgr As SytaVan.NTSTextBoxNum
+    Public WithEvents lbProgr As SytaVan.NTSLabel
+    Public WithEvents cmdAnnulla As SytaVan.NTSButton
+    Public WithEvents cmdConferma As SytaVan.NTSButton
+    Public WithEvents edAnno As SytaVan.NTSTextBoxNum
+    Public WithEvents lbAnno As SytaVan.NTSLabel
+    Public WithEvents pnPulsanti As SytaVan.NTSPanel
+    Public WithEvents pnFill As SytaVan.NTSPanel
 #End Region
 End Class

@@ -47,11 +47,11 @@ Public Class FRMCTAPRI
         InitControlsBeginEndInit(Me, False)
         Try
             ' With 9 digits the maximum is 999999999, which still fits an Integer (2147483647).
-            edProgr.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 131351805967875149, "Progressivo elaborazione"), "0", 9, 0, 999999999)
-            edAnno.SOLNONEXSetParam(oMenu, oApp.Tr(Me, 131352541871257157, "Anno"), "0", 4, 0, 9999)
-            edProgr.SOLNONEXForzaVisZoom = True
+            edProgr.NTSSetParam(oMenu, oApp.Tr(Me, 131351805967875149, "Progressivo elaborazione"), "0", 9, 0, 999999999)
+            edAnno.NTSSetParam(oMenu, oApp.Tr(Me, 131352541871257157, "Anno"), "0", 4, 0, 9999)
+            edProgr.NTSForzaVisZoom = True
 
-            SOLNONEXScriptExec("InitControls", Me, Nothing)
+            NTSScriptExec("InitControls", Me, Nothing)
         Catch ex As Exception
             GestErr(ex, Me, "")
         End Try
@@ -103,7 +103,7 @@ Public Class FRMCTAPRI
         Try
             ' F5 opens the lookup only while the run number field has focus.
             If edProgr.Focused Then
-                Zoom = SOLNONEXNewFormModal("FRMCTZOOM")
+                Zoom = NTSNewFormModal("FRMCTZOOM")
                 Zoom.Init(oMenu, oParam, DittaCorrente, Nothing)
 
                 Zoom.InitEntity(oCleGest)

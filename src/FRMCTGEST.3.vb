@@ -23,12 +23,12 @@ Partial Public Class FRMCTGEST
 
 #End Region
 
-    Public WithEvents grRighe As SOLNONEXGrid
-    Public WithEvents grvRighe As SOLNONEXGridView
-    Public WithEvents ctt_codfis As SOLNONEXGridColumn
-    Public WithEvents ctr_mese As SOLNONEXGridColumn
-    Public WithEvents ctr_trimestre As SOLNONEXGridColumn
-    Public WithEvents ctr_modulo As SOLNONEXGridColumn
+    Public WithEvents grRighe As NTSGrid
+    Public WithEvents grvRighe As NTSGridView
+    Public WithEvents ctt_codfis As NTSGridColumn
+    Public WithEvents ctr_mese As NTSGridColumn
+    Public WithEvents ctr_trimestre As NTSGridColumn
+    Public WithEvents ctr_modulo As NTSGridColumn
 
     Public Overridable Sub tlbNuovo_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) _
     Handles tlbNuovo.ItemClick
@@ -41,7 +41,7 @@ Partial Public Class FRMCTGEST
             ' A failed or refused save leaves the current communication on screen.
             If Not Salva(True, False) Then Exit Sub
 
-            fr = CType(SOLNONEXNewFormModal("FRMCTNUOV"), FRMCTNUOV)
+            fr = CType(NTSNewFormModal("FRMCTNUOV"), FRMCTNUOV)
             fr.Init(oMenu, Nothing, DittaCorrente, Nothing)
 
             fr.InitEntity(oCleGest)
@@ -58,7 +58,7 @@ Partial Public Class FRMCTGEST
 
             If oCleGest.nCountLog > 0 Then
                 If oApp.MsgBoxInfoYesNo_DefYes(oApp.Tr(Me, 131405169643064473, "Esistono dei messaggi nel file di log." & vbCrLf & "Vuoi visualizzarlo?")) = Windows.Forms.DialogResult.Yes Then
-                    Me.SOLNONEXProcessStart(oCleGest.LogFileName, "")
+                    Me.NTSProcessStart(oCleGest.LogFileName, "")
                 End If
             End If
 
@@ -97,7 +97,7 @@ Partial Public Class FRMCTGEST
         Try
             If Not Salva(True, False) Then Exit Sub
 
-            fr = CType(SOLNONEXNewFormModal("FRMCTAPRI"), FRMCTAPRI)
+            fr = CType(NTSNewFormModal("FRMCTAPRI"), FRMCTAPRI)
             fr.Init(oMenu, Nothing, DittaCorrente, Nothing)
 
             fr.InitEntity(oCleGest)
@@ -243,7 +243,7 @@ Partial Public Class FRMCTGEST
 
         Try
             'SE LA GRIGLIA E' VUOTA NON RIPRISTINARE
-            If CType(grvTestate, SOLNONEXGridView).SOLNONEXGetCurrentDataRow Is Nothing Then Exit Sub
+            If CType(grvTestate, NTSGridView).NTSGetCurrentDataRow Is Nothing Then Exit Sub
 
             ' Nothing is asked when neither header nor rows have changes.
             If Not (oCleGest.bTestataHasChanges _
@@ -263,9 +263,9 @@ Partial Public Class FRMCTGEST
                 ' The header is restored before the rows, each through its own binding source
                 ' position and filter.
                 Call oCleGest.Ripristina(dcTestate.Position, dcTestate.Filter, False)
-                CType(grvTestate, SOLNONEXGridView).SOLNONEXRipristinaRigaCorrenteAfter()
+                CType(grvTestate, NTSGridView).NTSRipristinaRigaCorrenteAfter()
                 Call oCleGest.Ripristina(dcRighe.Position, dcRighe.Filter, True)
-                CType(grvRighe, SOLNONEXGridView).SOLNONEXRipristinaRigaCorrenteAfter()
+                CType(grvRighe, NTSGridView).NTSRipristinaRigaCorrenteAfter()
 
                 If bNew Then
                     Call SetStato(enumStato.VUOTO)
@@ -287,12 +287,12 @@ Partial Public Class FRMCTGEST
             If oCleGest.bTestataHasChanges _
                     OrElse oCleGest.bRigheHasChanges Then Exit Sub
 
-            If grvRighe.Focused And CType(grvRighe, SOLNONEXGridView).SOLNONEXGetCurrentDataRow Is Nothing Then Exit Sub
+            If grvRighe.Focused And CType(grvRighe, NTSGridView).NTSGetCurrentDataRow Is Nothing Then Exit Sub
 
-            ' A current row must exist before the delete loop, because SOLNONEXDeleteRigaCorrente
+            ' A current row must exist before the delete loop, because NTSDeleteRigaCorrente
             ' always works on the current row.
-            If CType(grvRighe, SOLNONEXGridView).SOLNONEXGetCurrentDataRow Is Nothing Then
-                CType(grvRighe, SOLNONEXGridView).MoveFirst()
+            If CType(grvRighe, NTSGridView).NTSGetCurrentDataRow Is Nothing Then
+                CType(grvRighe, NTSGridView).MoveFirst()
             End If
 
 
@@ -304,14 +304,14 @@ Partial Public Class FRMCTGEST
             '*****************************************************
             '***** Cancellazione riga testata
             '******************************************************
-            If Not CType(grvTestate, SOLNONEXGridView).SOLNONEXDeleteRigaCorrente(dcTestate, False, Nothing) Then Exit Sub
+            If Not CType(grvTestate, NTSGridView).NTSDeleteRigaCorrente(dcTestate, False, Nothing) Then Exit Sub
 
             '*****************************************************
             '***** Cancellazione riga dettaglio
             '******************************************************
 
             For i As Integer = 0 To dsGest.Tables("CTRIGHE").Rows.Count - 1
-                If Not CType(grvRighe, SOLNONEXGridView).SOLNONEXDeleteRigaCorrente(dcRighe, False, Nothing) Then Exit Sub
+                If Not CType(grvRighe, NTSGridView).NTSDeleteRigaCorrente(dcRighe, False, Nothing) Then Exit Sub
             Next
             '****************************************************
             If Not oCleGest.Salva(True) Then Exit Sub
@@ -333,7 +333,7 @@ Partial Public Class FRMCTGEST
             ' New rows are added only while the rows grid has focus.
             If Not grvRighe.Focused Then Exit Sub
 
-            Call CType(grvRighe, SOLNONEXGridView).SOLNONEXNuovo("")
+            Call CType(grvRighe, NTSGridView).NTSNuovo("")
 
         Catch ex As Exception
             GestErr(ex, Me, "")
@@ -344,13 +344,13 @@ Partial Public Class FRMCTGEST
     Public Overridable Sub tlbRecordRipristina_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) _
     Handles tlbRecordRipristina.ItemClick
         Try
-            If Not grRighe.Focused Or CType(grvRighe, SOLNONEXGridView).SOLNONEXGetCurrentDataRow Is Nothing Then Exit Sub
+            If Not grRighe.Focused Or CType(grvRighe, NTSGridView).NTSGetCurrentDataRow Is Nothing Then Exit Sub
 
             ' The second argument is True when the toolbar raised the event and False when the
             ' handler is called from code with no sender.
-            If CType(grvRighe, SOLNONEXGridView).SOLNONEXRipristinaRigaCorrenteBefore(dcRighe, IIf(sender Is Nothing, False, True)) Then
+            If CType(grvRighe, NTSGridView).NTSRipristinaRigaCorrenteBefore(dcRighe, IIf(sender Is Nothing, False, True)) Then
                 Call oCleGest.Ripristina(dcRighe.Position, dcRighe.Filter, True)
-                CType(grvRighe, SOLNONEXGridView).SOLNONEXRipristinaRigaCorrenteAfter()
+                CType(grvRighe, NTSGridView).NTSRipristinaRigaCorrenteAfter()
             End If
 
         Catch ex As Exception
@@ -364,15 +364,15 @@ Partial Public Class FRMCTGEST
 
             ' Row deletion works only from the focused rows grid.
             If Not grvRighe.Focused Then Exit Sub
-            If CType(grvRighe, SOLNONEXGridView).SOLNONEXGetCurrentDataRow Is Nothing Then
+            If CType(grvRighe, NTSGridView).NTSGetCurrentDataRow Is Nothing Then
                 oApp.MsgBoxErr(oApp.Tr(Me, 131352729647321286, "Posizionarsi prima sulla riga da cancellare."))
                 Exit Sub
             End If
 
             ' Only rows with no pending edits can be deleted. Added or modified rows must be saved
             ' or restored first.
-            If CType(grvRighe, SOLNONEXGridView).SOLNONEXGetCurrentDataRow.RowState = DataRowState.Added _
-                            Or CType(grvRighe, SOLNONEXGridView).SOLNONEXGetCurrentDataRow.RowState = DataRowState.Modified Then Exit Sub
+            If CType(grvRighe, NTSGridView).NTSGetCurrentDataRow.RowState = DataRowState.Added _
+                            Or CType(grvRighe, NTSGridView).NTSGetCurrentDataRow.RowState = DataRowState.Modified Then Exit Sub
 
             ' A communication must keep at least one row. Removing the last one is done by
             ' deleting the whole communication.
@@ -383,7 +383,7 @@ Partial Public Class FRMCTGEST
 
             Me.Cursor = Cursors.WaitCursor
 
-            If Not CType(grvRighe, SOLNONEXGridView).SOLNONEXDeleteRigaCorrente(dcRighe, True, Nothing) Then Exit Sub
+            If Not CType(grvRighe, NTSGridView).NTSDeleteRigaCorrente(dcRighe, True, Nothing) Then Exit Sub
 
             If Not oCleGest.Salva(True) Then Exit Sub
 
@@ -418,7 +418,7 @@ Partial Public Class FRMCTGEST
             ValidaLastControl()
             If Not Salva(False, False) Then Exit Sub
 
-            fr = CType(SOLNONEXNewFormModal("FRMCTSTOT"), FRMCTSTOT)
+            fr = CType(NTSNewFormModal("FRMCTSTOT"), FRMCTSTOT)
             fr.Init(oMenu, Nothing, DittaCorrente, Nothing)
 
             fr.InitEntity(oCleGest)
@@ -442,7 +442,7 @@ Partial Public Class FRMCTGEST
 
             ' This reads header row 0, so it needs an open communication.
             strParam = NTSCStr(dsGest.Tables("CTTESTATE").Rows(0).Item("ctt_param"))
-            SOLNONEXBigBox(strParam, oApp.Tr(Me, 132288408881721963, "PARAMETRI ESTRAZIONE DATI"), 0, True, True, False)
+            NTSBigBox(strParam, oApp.Tr(Me, 132288408881721963, "PARAMETRI ESTRAZIONE DATI"), 0, True, True, False)
 
         Catch ex As Exception
             GestErr(ex, Me, "")
@@ -479,7 +479,7 @@ Partial Public Class FRMCTGEST
 
             Me.Cursor = Cursors.WaitCursor
 
-            fr = CType(SOLNONEXNewFormModal("FRMCTFILE"), FRMCTFILE)
+            fr = CType(NTSNewFormModal("FRMCTFILE"), FRMCTFILE)
             fr.Init(oMenu, Nothing, "", Nothing)
 
             fr.InitEntity(oCleGest)
@@ -548,7 +548,7 @@ Partial Public Class FRMCTGEST
             If oApp.MsgBoxInfoYesNo_DefYes(oApp.Tr(Me, 131390655038920702, "Desideri aprire la cartella in cui è stato generato il file XML?")) = Windows.Forms.DialogResult.Yes Then
                 ' The folder comes from strNomeFile. The zip, when made, has the same folder, so
                 ' the path holds for both.
-                Me.SOLNONEXProcessStart(Path.GetDirectoryName(oCleGest.strNomeFile), "")
+                Me.NTSProcessStart(Path.GetDirectoryName(oCleGest.strNomeFile), "")
             End If
 
         Catch ex As Exception
@@ -568,7 +568,7 @@ Partial Public Class FRMCTGEST
     Public Overridable Sub tlbGeneraPdf_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) _
     Handles tlbGeneraPdf.ItemClick
 
-        Dim ofd As New SOLNONEXOpenFileDialog
+        Dim ofd As New NTSOpenFileDialog
 
         Try
 
@@ -600,7 +600,7 @@ Partial Public Class FRMCTGEST
                     .InitialDirectory = Path.GetDirectoryName(oCleGest.strNomeFile)
                     .oMenu = oMenu
                     If ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
-                        Me.SOLNONEXProcessStart(.FileName, "")
+                        Me.NTSProcessStart(.FileName, "")
                     End If
                 End With
             End If

@@ -1,0 +1,352 @@
+' Stand-in for the DevExpress grid (XtraGrid: GridControl, GridView, GridColumn), which can't be
+' had here. GridControl hosts a Windows Forms DataGridView that shows the bound rows in the
+' columns the view lists, edits them through the binding source and raises the view's events.
+' Properties that only style are plain stored values.
+Imports System.ComponentModel
+
+Namespace Global.DevExpress.XtraGrid
+    Public Enum ColumnFilterMode
+        Value
+        DisplayText
+    End Enum
+
+    Public Class GridControl
+        Inherits UserControl
+        Implements ISupportInitialize
+
+        Public ReadOnly Grid As New DataGridView
+        Public ReadOnly Property ViewCollection As New List(Of DevExpress.XtraGrid.Views.Base.BaseView)
+        Public Property MenuManager As Object
+        Private _view As DevExpress.XtraGrid.Views.Base.BaseView
+        Private _ds As Object
+
+        Public Sub New()
+            Grid.Dock = DockStyle.Fill
+            Grid.AutoGenerateColumns = False
+            Grid.AllowUserToAddRows = False
+            Grid.AllowUserToDeleteRows = False
+            Grid.RowHeadersWidth = 24
+            Grid.SelectionMode = DataGridViewSelectionMode.CellSelect
+            Controls.Add(Grid)
+            AddHandler Grid.DoubleClick, Sub(s, e) If _view IsNot Nothing Then _view.RaiseDoubleClick(e)
+            ' A value the column can't take is refused in the cell, as the editor would refuse it.
+            AddHandler Grid.DataError, Sub(s, e) e.ThrowException = False
+        End Sub
+
+        Public Property MainView As DevExpress.XtraGrid.Views.Base.BaseView
+            Get
+                Return _view
+            End Get
+            Set(value As DevExpress.XtraGrid.Views.Base.BaseView)
+                _view = value
+                If value IsNot Nothing Then value.GridControl = Me
+            End Set
+        End Property
+
+        Public Property DataSource As Object
+            Get
+                Return _ds
+            End Get
+            Set(value As Object)
+                _ds = value
+                If _view IsNot Nothing Then _view.BuildColumns()
+                Grid.DataSource = value
+            End Set
+        End Property
+
+        Public Shadows ReadOnly Property Focused As Boolean
+            Get
+                Return ContainsFocus
+            End Get
+        End Property
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            If _view IsNot Nothing Then _view.BuildColumns()
+        End Sub
+    End Class
+End Namespace
+
+Namespace Global.DevExpress.XtraGrid.Columns
+    Public Class OptionsColumn
+        Public Property AllowEdit As Boolean = True
+        Public Property AllowSort As DevExpress.Utils.DefaultBoolean = DevExpress.Utils.DefaultBoolean.Default
+        Public Property [ReadOnly] As Boolean
+    End Class
+    Public Class OptionsColumnFilter
+        Public Property AllowFilter As Boolean = True
+    End Class
+
+    ''' <summary>How a column shows and edits its value; set by the host's NTSSetParam* calls.</summary>
+    Public Enum ColumnKind
+        Text
+        Number
+        [Date]
+        Check
+        Combo
+    End Enum
+
+    Public Class GridColumn
+        Inherits Component
+        Public Property Name As String = ""
+        Public Property Caption As String = ""
+        Public Property FieldName As String = ""
+        Private _visible As Boolean
+        Public Property Visible As Boolean
+            Get
+                Return _visible
+            End Get
+            Set(value As Boolean)
+                If _visible = value Then Exit Property
+                _visible = value
+                If View IsNot Nothing Then View.BuildColumns()
+            End Set
+        End Property
+        Public Property VisibleIndex As Integer = -1
+        Public Property Width As Integer = 75
+        Public Property Enabled As Boolean = True
+        Public Property FilterMode As DevExpress.XtraGrid.ColumnFilterMode
+        Public ReadOnly Property OptionsColumn As New OptionsColumn
+        Public ReadOnly Property OptionsFilter As New OptionsColumnFilter
+        Public ReadOnly Property AppearanceCell As New DevExpress.Utils.AppearanceObject
+        Public ReadOnly Property AppearanceHeader As New DevExpress.Utils.AppearanceObject
+        Public Property View As DevExpress.XtraGrid.Views.Base.ColumnView
+
+        Public Property Kind As ColumnKind = ColumnKind.Text
+        Public Property Format As String = ""
+        Public Property CheckedValue As Object = "S"
+        Public Property UncheckedValue As Object = "N"
+        Public Property ComboSource As DataTable
+        Public Property ComboDisplay As String = ""
+        Public Property ComboValue As String = ""
+        Public Property MaxLength As Integer
+
+        ''' <summary>The grid column that shows this column.</summary>
+        Public Overridable Function CreateGridColumn() As DataGridViewColumn
+            Dim c As DataGridViewColumn
+            Select Case Kind
+                Case ColumnKind.Check
+                    Dim k As New DataGridViewCheckBoxColumn
+                    k.TrueValue = CheckedValue
+                    k.FalseValue = UncheckedValue
+                    c = k
+                Case ColumnKind.Combo
+                    Dim k As New DataGridViewComboBoxColumn
+                    k.DataSource = ComboSource
+                    k.DisplayMember = ComboDisplay
+                    k.ValueMember = ComboValue
+                    k.DisplayStyle = DataGridViewComboBoxDisplayStyle.DropDownButton
+                    c = k
+                Case Else
+                    Dim k As New DataGridViewTextBoxColumn
+                    If MaxLength > 0 Then k.MaxInputLength = MaxLength
+                    c = k
+                    If Kind = ColumnKind.Number Then
+                        c.DefaultCellStyle.Format = Format
+                        c.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                    ElseIf Kind = ColumnKind.Date Then
+                        c.DefaultCellStyle.Format = "dd/MM/yyyy"
+                    End If
+            End Select
+            c.Name = If(Name <> "", Name, FieldName)
+            c.DataPropertyName = FieldName
+            c.HeaderText = Caption
+            c.Width = Width
+            c.ReadOnly = Not OptionsColumn.AllowEdit OrElse OptionsColumn.ReadOnly OrElse Not Enabled
+            c.SortMode = If(OptionsColumn.AllowSort = DevExpress.Utils.DefaultBoolean.False, DataGridViewColumnSortMode.NotSortable, DataGridViewColumnSortMode.Automatic)
+            Return c
+        End Function
+    End Class
+
+    Public Class GridColumnCollection
+        Inherits List(Of GridColumn)
+        Friend View As DevExpress.XtraGrid.Views.Base.ColumnView
+        Public Overloads Sub AddRange(ByVal cols As GridColumn())
+            For Each c As GridColumn In cols
+                c.View = View
+            Next
+            MyBase.AddRange(cols)
+        End Sub
+        Default Public Overloads ReadOnly Property Item(ByVal name As String) As GridColumn
+            Get
+                Return Me.FirstOrDefault(Function(c) String.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(c.FieldName, name, StringComparison.OrdinalIgnoreCase))
+            End Get
+        End Property
+    End Class
+End Namespace
+
+Namespace Global.DevExpress.XtraGrid.Views.Base
+    Public Enum ShowFilterPanelMode
+        [Default]
+        ShowAlways
+        Never
+    End Enum
+
+    Public Class BaseView
+        Inherits Component
+        Implements ISupportInitialize
+        Public Property Name As String = ""
+        Public Property GridControl As DevExpress.XtraGrid.GridControl
+        Public Event DoubleClick As EventHandler
+        Friend Sub RaiseDoubleClick(ByVal e As EventArgs)
+            RaiseEvent DoubleClick(Me, e)
+        End Sub
+        Public Overridable Sub BuildColumns()
+        End Sub
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    Public Class ColumnView
+        Inherits BaseView
+        Public ReadOnly Property Columns As New DevExpress.XtraGrid.Columns.GridColumnCollection
+        Public Sub New()
+            Columns.View = Me
+        End Sub
+    End Class
+End Namespace
+
+Namespace Global.DevExpress.XtraGrid.Views.Grid
+    Public Enum NewItemRowPosition
+        None
+        Top
+        Bottom
+    End Enum
+    Public Enum GroupFooterShowMode
+        Hidden
+        VisibleIfExpanded
+        VisibleAlways
+    End Enum
+
+    Public Class GridOptionsView
+        Public Property ShowGroupPanel As Boolean = True
+        Public Property NewItemRowPosition As NewItemRowPosition = NewItemRowPosition.None
+        Public Property ColumnAutoWidth As Boolean = True
+        Public Property ShowFilterPanelMode As DevExpress.XtraGrid.Views.Base.ShowFilterPanelMode
+        Public Property GroupFooterShowMode As GroupFooterShowMode
+    End Class
+    Public Class GridOptionsSelection
+        Public Property EnableAppearanceFocusedRow As Boolean = True
+    End Class
+    Public Class GridOptionsNavigation
+        Public Property UseTabKey As Boolean = True
+        Public Property EnterMoveNextColumn As Boolean
+    End Class
+    Public Class GridOptionsCustomization
+        Public Property AllowRowSizing As Boolean
+    End Class
+    Public Class GridOptionsFilter
+        Public Property AllowFilterEditor As Boolean = True
+    End Class
+
+    Public Class GridView
+        Inherits DevExpress.XtraGrid.Views.Base.ColumnView
+        Public ReadOnly Property OptionsView As New GridOptionsView
+        Public ReadOnly Property OptionsSelection As New GridOptionsSelection
+        Public ReadOnly Property OptionsNavigation As New GridOptionsNavigation
+        Public ReadOnly Property OptionsCustomization As New GridOptionsCustomization
+        Public ReadOnly Property OptionsFilter As New GridOptionsFilter
+        Public ReadOnly Property Appearance As New DevExpress.Utils.AppearanceObject
+        Public Property ActiveFilterEnabled As Boolean = True
+        Public Property RowHeight As Integer = -1
+        Public Property MinRowHeight As Integer
+        Private _enabled As Boolean = True
+        Public Property Enabled As Boolean
+            Get
+                Return _enabled
+            End Get
+            Set(value As Boolean)
+                _enabled = value
+                If GridControl Is Nothing Then Exit Property
+                GridControl.Grid.ReadOnly = Not value OrElse Not AllowUpdate()
+                GridControl.Grid.AllowUserToAddRows = value AndAlso AllowInsert()
+                GridControl.Grid.AllowUserToDeleteRows = value AndAlso AllowDelete()
+            End Set
+        End Property
+
+        Protected Overridable Function AllowUpdate() As Boolean
+            Return True
+        End Function
+        Protected Overridable Function AllowInsert() As Boolean
+            Return OptionsView.NewItemRowPosition <> NewItemRowPosition.None
+        End Function
+        Protected Overridable Function AllowDelete() As Boolean
+            Return False
+        End Function
+
+        Public ReadOnly Property Grid As DataGridView
+            Get
+                Return GridControl.Grid
+            End Get
+        End Property
+
+        ''' <summary>The grid shows the visible columns in their VisibleIndex order.</summary>
+        Public Overrides Sub BuildColumns()
+            If GridControl Is Nothing Then Exit Sub
+            Dim g As DataGridView = GridControl.Grid
+            g.Columns.Clear()
+            For Each c In Columns.Where(Function(x) x.Visible AndAlso x.VisibleIndex >= 0).OrderBy(Function(x) x.VisibleIndex)
+                g.Columns.Add(c.CreateGridColumn())
+            Next
+            g.ReadOnly = Not _enabled OrElse Not AllowUpdate()
+            g.AllowUserToAddRows = _enabled AndAlso AllowInsert()
+            g.AllowUserToDeleteRows = _enabled AndAlso AllowDelete()
+            g.AutoSizeColumnsMode = If(OptionsView.ColumnAutoWidth, DataGridViewAutoSizeColumnsMode.Fill, DataGridViewAutoSizeColumnsMode.None)
+            g.StandardTab = Not OptionsNavigation.UseTabKey
+            If RowHeight > 0 Then g.RowTemplate.Height = RowHeight
+        End Sub
+
+        Public ReadOnly Property Focused As Boolean
+            Get
+                Return GridControl IsNot Nothing AndAlso GridControl.ContainsFocus
+            End Get
+        End Property
+
+        ''' <summary>Row of the data source under the grid's current cell, Nothing on the new-row line.</summary>
+        Public Function GetFocusedDataRow() As DataRow
+            If GridControl Is Nothing OrElse GridControl.Grid.CurrentRow Is Nothing Then Return Nothing
+            Dim v As DataRowView = TryCast(GridControl.Grid.CurrentRow.DataBoundItem, DataRowView)
+            If v Is Nothing Then Return Nothing
+            Return v.Row
+        End Function
+
+        Public Sub MoveFirst()
+            Dim g As DataGridView = GridControl.Grid
+            If g.Rows.Count > 0 AndAlso g.Columns.Count > 0 Then
+                g.CurrentCell = g.Rows(0).Cells(g.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.Visible).Index)
+            End If
+        End Sub
+
+        ''' <summary>Ends the cell edit in progress and hands the value to the row.</summary>
+        Public Sub CloseEditor()
+            If GridControl Is Nothing Then Exit Sub
+            GridControl.Grid.EndEdit()
+        End Sub
+
+        ''' <summary>Ends the row edit, so the data source holds the row's values.</summary>
+        Public Sub UpdateCurrentRow()
+            If GridControl Is Nothing Then Exit Sub
+            CloseEditor()
+            Dim bs As BindingSource = TryCast(GridControl.DataSource, BindingSource)
+            If bs IsNot Nothing Then bs.EndEdit()
+        End Sub
+    End Class
+End Namespace
+
+Namespace Global.DevExpress.XtraGrid.Menu
+End Namespace
+Namespace Global.DevExpress.XtraTreeList
+End Namespace
+Namespace Global.DevExpress.Utils.Menu
+End Namespace
+Namespace Global.DevExpress.Utils.Extensions
+End Namespace
+Namespace Global.DevExpress.Utils.Svg
+End Namespace
+Namespace Global.DevExpress.Data.Helpers
+    Public Class ExpressiveSortInfo
+    End Class
+End Namespace
