@@ -235,9 +235,9 @@ Public Class CLDCTGEST
                     strError = oApp.Tr(Me, 131389713647502202, "Errore durante la creazione della tabella CTRIGHE.")
                     Return False
                 End If
-            Else
-                ' These columns are checked and added only when CTRIGHE already existed before
-                ' this call.
+            End If
+            ' These columns are checked and added also when CTRIGHE has just been created.
+            If True Then
                 For Each strCampo As String In {"ctr_opstraor", "ctr_metodo"}
                     strSQL = " SELECT sys.columns.* " &
                              " FROM sys.objects INNER JOIN sys.columns ON sys.objects.object_id = sys.columns.object_id " &

@@ -8,6 +8,9 @@ set -euo pipefail
 DIR=$(cd "$(dirname "$0")" && pwd)
 RESET=0
 [ "${1:-}" = "--reset" ] && RESET=1
+# SYTAVAN_DB, when set, is a suffix giving a separate pair of databases (e.g. one per test run).
+PRC=sytaprc${SYTAVAN_DB:-}
+AZI=sytaazi${SYTAVAN_DB:-}
 
 # Table names as SQL Server treats them (any case), case-insensitive text, and backslashes
 # taken literally in string literals as SQL Server does.
@@ -53,7 +56,7 @@ if [ "$(sql 'SELECT @@lower_case_table_names, @@sql_mode LIKE "%NO_BACKSLASH_ESC
 fi
 
 if [ $RESET = 1 ]; then
-  sql 'DROP DATABASE IF EXISTS sytaprc; DROP DATABASE IF EXISTS sytaazi;'
+  sql "DROP DATABASE IF EXISTS $PRC; DROP DATABASE IF EXISTS $AZI;"
 fi
 
 has_table() { [ "$(sql "SELECT COUNT(*) FROM information_schema.TABLES WHERE TABLE_SCHEMA = '$1' AND TABLE_NAME = '$2'")" != 0 ]; }
@@ -70,23 +73,23 @@ load() {
   echo "setup.sh: loaded $db"
 }
 
-has_table sytaprc release || { sql 'DROP DATABASE IF EXISTS sytaprc'; load sytaprc "$DIR/sytaprc.sql"; }
-has_table sytaazi tabanaz || { sql 'DROP DATABASE IF EXISTS sytaazi'; load sytaazi "$DIR/sytaazi.sql" "$DIR/demo.sql"; }
+has_table $PRC release || { sql "DROP DATABASE IF EXISTS $PRC"; load $PRC "$DIR/sytaprc.sql"; }
+has_table $AZI tabanaz || { sql "DROP DATABASE IF EXISTS $AZI"; load $AZI "$DIR/sytaazi.sql" "$DIR/demo.sql"; }
 
 sql 'CREATE DATABASE IF NOT EXISTS sys'
-for db in sytaprc sytaazi; do
+for db in $PRC $AZI; do
   mariadb "$db" < "$DIR/catalog.sql"
 done
 
 for host in localhost 127.0.0.1; do
   sql "CREATE USER IF NOT EXISTS 'sytavan'@'$host' IDENTIFIED BY 'sytavan';
        ALTER USER 'sytavan'@'$host' IDENTIFIED BY 'sytavan';
-       GRANT ALL PRIVILEGES ON sytaprc.* TO 'sytavan'@'$host';
-       GRANT ALL PRIVILEGES ON sytaazi.* TO 'sytavan'@'$host';
+       GRANT ALL PRIVILEGES ON $PRC.* TO 'sytavan'@'$host';
+       GRANT ALL PRIVILEGES ON $AZI.* TO 'sytavan'@'$host';
        GRANT SELECT ON sys.objects TO 'sytavan'@'$host';
        GRANT SELECT ON sys.columns TO 'sytavan'@'$host';
        GRANT SELECT ON sys.databases TO 'sytavan'@'$host';
        GRANT SELECT ON sys.syscolumns TO 'sytavan'@'$host';"
 done
 
-echo "setup.sh: MariaDB ready (sytaprc, sytaazi, user sytavan)"
+echo "setup.sh: MariaDB ready ($PRC, $AZI, user sytavan)"

@@ -1,0 +1,89 @@
+Imports System.Globalization
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The test environment, as the launcher prepares it: fresh demo databases (stubs/db/setup.sh
+''' --reset, once a run, suffix SYTAVAN_DB or "_test"), folders in a temporary directory, the host's
+''' CLE__APP and CLE__MENU, and an answerer that records the messages and answers the questions.
+''' </summary>
+Public Class Ambiente
+    Public Shared ReadOnly Radice As String = TrovaRadice()
+    Public Shared ReadOnly Suffisso As String = If(Environment.GetEnvironmentVariable("SYTAVAN_DB"), "_test")
+    Private Shared bDbPronto As Boolean
+
+    Public ReadOnly oApp As New CLE__APP
+    Public ReadOnly oMenu As CLE__MENU
+    Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "sytavan_" & Guid.NewGuid.ToString("N"))
+    Public ReadOnly Messaggi As New List(Of String)
+    ''' <summary>Answers to the next questions, in order; a question with none left is answered yes.</summary>
+    Public ReadOnly Risposte As New Queue(Of MsgBoxResult)
+
+    Public Sub New(Optional ByVal bDbNuovo As Boolean = False)
+        Thread.CurrentThread.CurrentCulture = CultureInfo.GetCultureInfo("it-IT")
+        If Not bDbPronto OrElse bDbNuovo Then
+            Esegui("bash", """" & Path.Combine(Radice, "stubs", "db", "setup.sh") & """ --reset")
+            bDbPronto = True
+        End If
+        Directory.CreateDirectory(Cartella)
+        Dim strIni As String = Path.Combine(Cartella, "sytavan.ini")
+        File.WriteAllLines(strIni, {"Ditta=DEMO", "DbAzi=sytaazi" & Suffisso, "DbPrc=sytaprc" & Suffisso,
+                                    "AscDir=asc", "RptDir=" & Path.Combine(Radice, "src", "Rpt"), "NetDir=net", "MailPickupDir=" & Path.Combine(Cartella, "mail")})
+        oApp.LeggiImpostazioni(strIni)
+        oMenu = New CLE__MENU(oApp)
+        oApp.MessageHandler = Function(m, s)
+                                  Messaggi.Add(m)
+                                  If (s And MsgBoxStyle.YesNo) = MsgBoxStyle.YesNo Then Return If(Risposte.Count > 0, Risposte.Dequeue(), MsgBoxResult.Yes)
+                                  Return MsgBoxResult.Ok
+                              End Function
+    End Sub
+
+    ''' <summary>The entity as the main window creates it, its messages recorded (MSG_YESNO answered from Risposte).</summary>
+    Public Function Entita() As CLECTGEST
+        Dim o As Object = Nothing
+        Dim strErr As String = ""
+        Assert.True(NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BNCTGEST", "BECTGEST", o, strErr), strErr)
+        Dim ent As CLECTGEST = CType(o, CLECTGEST)
+        AddHandler ent.RemoteEvent, AddressOf Ascolta
+        Assert.True(ent.Init(oApp, Nothing, Nothing))
+        Return ent
+    End Function
+
+    Public Sub Ascolta(ByVal sender As Object, ByRef e As NTSEventArgs)
+        If e.TipoEvento = "GRIAGG" OrElse e.TipoEvento = "NomeFile" Then Exit Sub
+        Messaggi.Add(e.Message)
+        If e.TipoEvento = "MSG_YESNO" Then e.RetValue = If(Risposte.Count = 0 OrElse Risposte.Dequeue() = MsgBoxResult.Yes, "SI", "NO")
+    End Sub
+
+    ''' <summary>One value of the company database.</summary>
+    Public Function Valore(ByVal strSQL As String) As Object
+        Dim o As New CLD__BASE
+        o.Init(oApp)
+        Dim dt As DataTable = CType(o.OpenRecordset(strSQL), DataTable)
+        Return If(dt.Rows.Count = 0, Nothing, dt.Rows(0)(0))
+    End Function
+
+    Public Function Esegui(ByVal strSQL As String, Optional ByVal tipo As CLE__APP.DBTIPO = CLE__APP.DBTIPO.DBAZI) As Integer
+        Dim o As New CLD__BASE
+        o.Init(oApp)
+        Return o.Execute(strSQL, tipo)
+    End Function
+
+    Private Shared Sub Esegui(ByVal strProg As String, ByVal strArgs As String)
+        Dim psi As New ProcessStartInfo(strProg, strArgs) With {.UseShellExecute = False}
+        psi.EnvironmentVariables("SYTAVAN_DB") = Suffisso
+        Using p As Process = Process.Start(psi)
+            p.WaitForExit()
+            If p.ExitCode <> 0 Then Throw New Exception(strProg & " " & strArgs & " exit " & p.ExitCode)
+        End Using
+    End Sub
+
+    Private Shared Function TrovaRadice() As String
+        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While d IsNot Nothing AndAlso Not File.Exists(Path.Combine(d.FullName, "src", "SytaVan.vbproj"))
+            d = d.Parent
+        End While
+        Return d.FullName
+    End Function
+End Class
