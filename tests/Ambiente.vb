@@ -87,3 +87,29 @@ Public Class Ambiente
         Return d.FullName
     End Function
 End Class
+
+Partial Public Class Ambiente
+    ''' <summary>
+    ''' A new communication as FRMCTNUOV hands it to the entity (progressive from GetProgressivo,
+    ''' the quarter's period), elaborated and saved; ds holds it afterwards.
+    ''' </summary>
+    Public Function NuovaComunicazione(ByVal ent As CLECTGEST, ByRef ds As DataSet, ByVal nAnno As Integer, ByVal strPeriodicita As String, ByVal nTrimestre As Integer, Optional ByVal bSalva As Boolean = True) As Boolean
+        Dim nProgr As Integer = 0
+        Assert.True(ent.GetProgressivo(nAnno, nProgr))
+        ent.nProgr = nProgr
+        ent.strDescrElab = "Prova " & strPeriodicita & nTrimestre
+        ent.nAnno = nAnno
+        ent.strPeriodicita = strPeriodicita
+        ent.b1Trimestre = nTrimestre = 1
+        ent.b2Trimestre = nTrimestre = 2
+        ent.b3Trimestre = nTrimestre = 3
+        ent.b4Trimestre = nTrimestre = 4
+        ent.strCodFisDich = "RSSMRA80A01H501U"
+        ent.nCodCarica = 1
+        ent.bFirmaDich = True
+        ent.strInizioPeriodo = New Date(nAnno, nTrimestre * 3 - 2, 1).ToString("dd/MM/yyyy")
+        ent.strFinePeriodo = New Date(nAnno, nTrimestre * 3, 1).AddMonths(1).AddDays(-1).ToString("dd/MM/yyyy")
+        If Not ent.Elabora(ds) Then Return False
+        Return Not bSalva OrElse ent.Salva(False)
+    End Function
+End Class
