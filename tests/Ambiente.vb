@@ -28,7 +28,7 @@ Public Class Ambiente
         End If
         Directory.CreateDirectory(Cartella)
         Dim strIni As String = Path.Combine(Cartella, "sytavan.ini")
-        File.WriteAllLines(strIni, {"Ditta=DEMO", "DbAzi=sytaazi" & Suffisso, "DbPrc=sytaprc" & Suffisso,
+        File.WriteAllLines(strIni, {"Ditta=DEMO", "Opener=true", "DbAzi=sytaazi" & Suffisso, "DbPrc=sytaprc" & Suffisso,
                                     "AscDir=asc", "RptDir=" & Path.Combine(Radice, "src", "Rpt"), "NetDir=net", "MailPickupDir=" & Path.Combine(Cartella, "mail")})
         oApp.LeggiImpostazioni(strIni)
         oMenu = New CLE__MENU(oApp)
@@ -47,6 +47,8 @@ Public Class Ambiente
         Dim ent As CLECTGEST = CType(o, CLECTGEST)
         AddHandler ent.RemoteEvent, AddressOf Ascolta
         Assert.True(ent.Init(oApp, Nothing, Nothing))
+        Dim strErr2 As String = ""
+        Assert.True(ent.EsistonoTabelle(strErr2), strErr2)
         Return ent
     End Function
 
@@ -111,5 +113,28 @@ Partial Public Class Ambiente
         ent.strFinePeriodo = New Date(nAnno, nTrimestre * 3, 1).AddMonths(1).AddDays(-1).ToString("dd/MM/yyyy")
         If Not ent.Elabora(ds) Then Return False
         Return Not bSalva OrElse ent.Salva(False)
+    End Function
+End Class
+
+Partial Public Class Ambiente
+    ''' <summary>Runs azione, once, on the next visible form of type T: the user's part in a modal dialog.</summary>
+    Public Shared Sub AlDialogo(Of T As Form)(ByVal azione As Action(Of T))
+        Dim h As EventHandler = Nothing
+        h = Sub(s, e)
+                Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                If f Is Nothing Then Exit Sub
+                RemoveHandler Application.Idle, h
+                azione(f)
+            End Sub
+        AddHandler Application.Idle, h
+    End Sub
+
+    ''' <summary>The main window as the launcher opens it.</summary>
+    Public Function Finestra() As FRMCTGEST
+        Dim f As New FRMCTGEST
+        Assert.True(f.Init(oMenu, Nothing, "DEMO"))
+        f.Show()
+        Application.DoEvents()
+        Return f
     End Function
 End Class

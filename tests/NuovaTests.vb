@@ -1,15 +1,30 @@
 ''' <summary>Job 2: a new communication from the VAT settlements.</summary>
 Public Class NuovaTests
     <Fact>
-    Public Sub MonthlyQuarterGivesOneRowPerSettlementAndIsSaved()
+    Public Sub NuovoFromTheMainWindowFillsGridsAndSalvaStoresThem()
         Dim amb As New Ambiente
-        Dim ent As CLECTGEST = amb.Entita()
-        Dim ds As New DataSet
-        Assert.True(amb.NuovaComunicazione(ent, ds, 2024, "M", 1), String.Join(vbLf, amb.Messaggi))
-        Dim righe As DataTable = ds.Tables("CTRIGHE")
-        Assert.Equal(3, righe.Rows.Count)
-        Assert.Equal(15000D, CDec(righe.Rows(0)("ctr_totoperatt")))
-        Assert.Equal(6000D, CDec(righe.Rows(0)("ctr_totoperpass")))
-        Assert.Equal(3L, CLng(amb.Valore("SELECT COUNT(*) FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_progr = " & ent.nProgr)))
+        Using f As FRMCTGEST = amb.Finestra()
+            Ambiente.AlDialogo(Of FRMCTNUOV)(Sub(d)
+                                                  d.edAnno.Text = "2024"
+                                                  d.cbPeriodicita.SelectedValue = "M"
+                                                  d.ck1Trim.Checked = True
+                                                  d.edDescr.Text = "Primo trimestre"
+                                                  d.edCodFisDich.Text = "RSSMRA80A01H501U"
+                                                  d.cbCodCarica.SelectedValue = "1"
+                                                  d.ckImpTrasmissione.Checked = False
+                                                  d.ckFirmaDich.Checked = True
+                                                  d.cmdConferma.PerformClick()
+                                                  If d.Visible Then d.cmdAnnulla.PerformClick()
+                                              End Sub)
+            f.tlbNuovo.PerformClick()
+            Assert.True(f.tlbSalva.Enabled, String.Join(vbLf, amb.Messaggi))
+            Assert.Equal(3, f.grRighe.Grid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+            Assert.Equal("Primo trimestre", f.edCtt_descr.Text)
+            f.tlbSalva.PerformClick()
+            Dim nProgr As Integer = f.oCleGest.nProgr
+            Assert.Equal(3L, CLng(amb.Valore("SELECT COUNT(*) FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_progr = " & nProgr)))
+            Assert.Equal(15000D, CDec(amb.Valore("SELECT ctr_totoperatt FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_mese = 1 AND ctr_progr = " & nProgr)))
+            Assert.Equal("Primo trimestre", amb.Valore("SELECT ctt_descr FROM cttestate WHERE ctt_annoimp = 2024 AND ctt_progr = " & nProgr))
+        End Using
     End Sub
 End Class
