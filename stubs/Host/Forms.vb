@@ -16,6 +16,7 @@ Public Class FRM__CHIL
     Public dttSmartArt As New DataTable
     Private bActivated As Boolean
     Private oLastSender As Object
+    Private bChiuso As Boolean
 
     ''' <summary>Raised once, the first time the form is activated.</summary>
     Public Event ActivatedFirst As EventHandler
@@ -30,6 +31,11 @@ Public Class FRM__CHIL
         DittaCorrente = If(Ditta <> "", Ditta, oApp.Ditta)
         Return True
     End Function
+
+    Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+        bChiuso = True
+        MyBase.OnFormClosed(e)
+    End Sub
 
     Protected Overrides Sub OnActivated(ByVal e As EventArgs)
         MyBase.OnActivated(e)
@@ -48,8 +54,12 @@ Public Class FRM__CHIL
         MyBase.OnKeyDown(e)
     End Sub
 
-    ''' <summary>Shows what the entity says: a plain message, MSG_INFO, MSG_YESNO (answer in RetValue "SI"/"NO").</summary>
+    ''' <summary>
+    ''' Shows what the entity says: a plain message, MSG_INFO, MSG_YESNO (answer in RetValue
+    ''' "SI"/"NO"). A closed window shows nothing: a dialog stays subscribed to the entity it shared.
+    ''' </summary>
     Public Overridable Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As NTSEventArgs)
+        If bChiuso OrElse IsDisposed Then Exit Sub
         oLastSender = sender
         Select Case e.TipoEvento.ToUpperInvariant
             Case ""
