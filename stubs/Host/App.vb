@@ -78,6 +78,7 @@ Public Class CLE__APP
         ChildImageDir = Cartella("ChildImageDir", strBase)
         NetDir = Cartella("NetDir", strBase)
         ServerDir = Cartella("ServerDir", strBase)
+        If Setting("MailPickupDir", "") <> "" Then Settings("MailPickupDir") = Path.GetFullPath(Path.Combine(strBase, Setting("MailPickupDir", "")))
     End Sub
 
     Public Function Setting(ByVal strKey As String, ByVal strDefault As String) As String
