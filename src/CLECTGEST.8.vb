@@ -336,10 +336,10 @@ Partial Public Class CLECTGEST
             ' Cleared only after a successful save.
             bTestataHasChanges = False
 
-            ' The email is sent only after the save. A send failure returns False even though the
-            ' file and the saved ID are already in place.
+            ' The email is sent only after the save. A send failure leaves the file generated: the
+            ' caller reports it from bInvioOK1 and bInvioOK2.
             If strIndirEmail <> "" Then
-                If Not InviaFileEmail() Then Return (False)
+                InviaFileEmail()
             End If
 
             Return True

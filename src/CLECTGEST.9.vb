@@ -46,6 +46,10 @@ Partial Public Class CLECTGEST
 
             End If
 
+            ' Each run reports its own outcome, not an earlier run's.
+            bInvioOK1 = True
+            bInvioOK2 = True
+
             ' When compressing, the attachments are the .zip names in place of the .xml ones.
             If bComprimiXml = True Then
 
@@ -90,13 +94,15 @@ Partial Public Class CLECTGEST
 
             If strIndirEmail.Trim <> "" Then
 
-                ' A failure on the first address returns before the second is tried.
+                ' A failure on the first address returns before the second is tried, so the second
+                ' counts as not sent.
                 oCleSend.InviaMail(strDittaCorrente, strIndirEmail, "", "", strOGGMAIL, Stringhe, False, strBODYMail, strErrore)
 
                 If strErrore <> "" Then
 
                     ThrowRemoteEvent(New NTSEventArgs("", oApp.Tr(Me, 129357501467157052, strErrore)))
                     bInvioOK1 = False
+                    bInvioOK2 = False
                     InviaFileEmail = False
                     Exit Function
 
