@@ -73,9 +73,9 @@ Public Class FRM__CHIL
         End Select
     End Sub
 
-    ''' <summary>True while the event being handled comes from an entity that this form is listening to (it is the active form's).</summary>
+    ''' <summary>True when the event being handled is for this window: it is not closed.</summary>
     Public Function IsMyThrowRemoteEvent() As Boolean
-        Return Not (Form.ActiveForm IsNot Nothing AndAlso Form.ActiveForm IsNot Me AndAlso TypeOf Form.ActiveForm Is FRM__CHIL AndAlso Form.ActiveForm.Modal AndAlso Me.Visible AndAlso False)
+        Return Not bChiuso
     End Function
 
     Public Function IsBis() As Boolean
