@@ -22,6 +22,12 @@ Public Class Ambiente
 
     Public Sub New(Optional ByVal bDbNuovo As Boolean = False)
         Thread.CurrentThread.CurrentCulture = CultureInfo.GetCultureInfo("it-IT")
+        ' A dialog an earlier test waited for and never saw is not this test's.
+        For Each h In InAttesa
+            RemoveHandler Application.Idle, h
+        Next
+        InAttesa.Clear()
+        ErroriDialogo.Clear()
         If Not bDbPronto OrElse bDbNuovo Then
             Esegui("bash", """" & Path.Combine(Radice, "stubs", "db", "setup.sh") & """ --reset")
             bDbPronto = True
@@ -95,11 +101,11 @@ Partial Public Class Ambiente
     ''' A new communication as FRMCTNUOV hands it to the entity (progressive from GetProgressivo,
     ''' the quarter's period), elaborated and saved; ds holds it afterwards.
     ''' </summary>
-    Public Function NuovaComunicazione(ByVal ent As CLECTGEST, ByRef ds As DataSet, ByVal nAnno As Integer, ByVal strPeriodicita As String, ByVal nTrimestre As Integer, Optional ByVal bSalva As Boolean = True) As Boolean
+    Public Function NuovaComunicazione(ByVal ent As CLECTGEST, ByRef ds As DataSet, ByVal nAnno As Integer, ByVal strPeriodicita As String, ByVal nTrimestre As Integer, Optional ByVal bSalva As Boolean = True, Optional ByVal strDescr As String = "") As Boolean
         Dim nProgr As Integer = 0
         Assert.True(ent.GetProgressivo(nAnno, nProgr))
         ent.nProgr = nProgr
-        ent.strDescrElab = "Prova " & strPeriodicita & nTrimestre
+        ent.strDescrElab = If(strDescr <> "", strDescr, "Prova " & strPeriodicita & nTrimestre)
         ent.nAnno = nAnno
         ent.strPeriodicita = strPeriodicita
         ent.b1Trimestre = nTrimestre = 1
@@ -117,6 +123,8 @@ Partial Public Class Ambiente
 End Class
 
 Partial Public Class Ambiente
+    Public Shared ReadOnly ErroriDialogo As New List(Of String)
+
     ''' <summary>Runs azione, once, on the next visible form of type T: the user's part in a modal dialog.</summary>
     Public Shared Sub AlDialogo(Of T As Form)(ByVal azione As Action(Of T))
         Dim h As EventHandler = Nothing
@@ -124,10 +132,20 @@ Partial Public Class Ambiente
                 Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
                 If f Is Nothing Then Exit Sub
                 RemoveHandler Application.Idle, h
-                azione(f)
+                InAttesa.Remove(h)
+                Try
+                    azione(f)
+                Catch ex As Exception
+                    ' A failed check closes the dialog, so the test goes on to report it.
+                    ErroriDialogo.Add(ex.Message)
+                    f.Close()
+                End Try
             End Sub
         AddHandler Application.Idle, h
+        InAttesa.Add(h)
     End Sub
+
+    Private Shared ReadOnly InAttesa As New List(Of EventHandler)
 
     ''' <summary>The main window as the launcher opens it.</summary>
     Public Function Finestra() As FRMCTGEST

@@ -24,6 +24,9 @@ Public Class CLD__BASE
     ''' <summary>A query's rows: a DataTable, or, with a table name, a DataSet holding them under that name (added to ds when given).</summary>
     Public Overridable Function OpenRecordset(ByVal strSQL As String, Optional ByVal tipo As CLE__APP.DBTIPO = CLE__APP.DBTIPO.DBAZI, Optional ByVal strTabella As String = "", Optional ByVal ds As DataSet = Nothing) As Object
         Dim dt As New DataTable(If(strTabella = "", "Table", strTabella))
+        ' The keys read with the schema (for the column lengths) are not enforced: a join repeats them.
+        Dim dsCarica As New DataSet With {.EnforceConstraints = False}
+        dsCarica.Tables.Add(dt)
         Dim cn As MySqlConnection = If(oTrans IsNot Nothing AndAlso tipo = CLE__APP.DBTIPO.DBAZI, oTransCn, Apri(tipo))
         Try
             Using cmd As New MySqlCommand(SqlTranslate.ToMariaDb(strSQL), cn)
@@ -39,6 +42,7 @@ Public Class CLD__BASE
         ' The keys and NOT NULL rules stay in the database: the module edits the rows freely.
         dt.PrimaryKey = Nothing
         dt.Constraints.Clear()
+        dsCarica.Tables.Remove(dt)
         For Each c As DataColumn In dt.Columns
             c.AllowDBNull = True
             c.ReadOnly = False

@@ -488,9 +488,17 @@ Public Class NTSGridView
 
     ''' <summary>Deletes the current row of the binding source, asking first when bChiedi.</summary>
     Public Function NTSDeleteRigaCorrente(ByVal dc As BindingSource, ByVal bChiedi As Boolean, ByVal oPar As Object) As Boolean
-        If dc Is Nothing OrElse dc.Current Is Nothing Then Return False
+        If dc Is Nothing OrElse dc.Count = 0 Then Return False
+        ' After a removal Mono can leave the position past the last row: the current row is the last.
+        If dc.Position >= dc.Count OrElse dc.Position < 0 Then dc.Position = dc.Count - 1
         If bChiedi AndAlso oMenu IsNot Nothing AndAlso oMenu.App.MsgBoxInfoYesNo_DefNo("Confermi la cancellazione della riga?") <> DialogResult.Yes Then Return False
-        dc.RemoveCurrent()
+        ' Mono's DataView can still list a row just deleted: the next row left is taken then.
+        Dim v As DataRowView = CType(dc(dc.Position), DataRowView)
+        If v.Row.RowState = DataRowState.Deleted OrElse v.Row.RowState = DataRowState.Detached Then
+            v = dc.List.Cast(Of DataRowView).FirstOrDefault(Function(x) x.Row.RowState <> DataRowState.Deleted AndAlso x.Row.RowState <> DataRowState.Detached)
+            If v Is Nothing Then Return False
+        End If
+        v.Delete()
         Return True
     End Function
 

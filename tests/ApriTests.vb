@@ -1,0 +1,139 @@
+''' <summary>Jobs 3-5 and 7: open (by key and through the zoom), edit and save, row commands, delete, parameters.</summary>
+Public Class ApriTests
+    Private ReadOnly amb As New Ambiente
+    Private ReadOnly nProgr As Integer
+    Private ReadOnly strDescr As String = "Apri " & Guid.NewGuid.ToString("N").Substring(0, 8)
+
+    Public Sub New()
+        Dim ds As New DataSet
+        Assert.True(amb.NuovaComunicazione(amb.Entita(), ds, 2024, "M", 1, True, strDescr), String.Join(vbLf, amb.Messaggi))
+        nProgr = CInt(ds.Tables("CTTESTATE").Rows(0)("ctt_progr"))
+    End Sub
+
+    ''' <summary>Apri from the toolbar, the key typed in FRMCTAPRI.</summary>
+    Private Sub Apri(ByVal f As FRMCTGEST, ByVal nNum As Integer)
+        Ambiente.AlDialogo(Of FRMCTAPRI)(Sub(d)
+                                              d.edProgr.Text = nNum.ToString
+                                              d.edAnno.Text = "2024"
+                                              d.cmdConferma.PerformClick()
+                                              If d.Visible Then d.cmdAnnulla.PerformClick()
+                                          End Sub)
+        f.tlbApri.PerformClick()
+        Assert.Empty(Ambiente.ErroriDialogo)
+    End Sub
+
+    Private Function Righe(ByVal f As FRMCTGEST) As DataTable
+        Return f.dsGest.Tables("CTRIGHE")
+    End Function
+
+    <Fact>
+    Public Sub OpenByKeyRefusesWrongKeyAndSetsQuarter()
+        Using f As FRMCTGEST = amb.Finestra()
+            Apri(f, 999)
+            Assert.Contains("Elaborazione inesistente.", amb.Messaggi)
+            Assert.False(f.tlbSalva.Enabled)
+            Apri(f, nProgr)
+            Assert.True(f.tlbSalva.Enabled, String.Join(vbLf, amb.Messaggi))
+            Assert.Equal(3, Righe(f).Rows.Count)
+            Assert.True(f.oCleGest.b1Trimestre)
+            Assert.Equal("31/03/2024", f.oCleGest.strFinePeriodo)
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("anno")>
+    <InlineData("descr")>
+    <InlineData("conferma")>
+    Public Sub ZoomListsFiltersAndOpens(ByVal strModo As String)
+        Using f As FRMCTGEST = amb.Finestra()
+            Dim nElenco As Integer = -1
+            Dim nScelto As Integer = -1
+            Ambiente.AlDialogo(Of FRMCTAPRI)(Sub(d)
+                                                  Ambiente.AlDialogo(Of FRMCTZOOM)(Sub(z)
+                                                                                        Select Case strModo
+                                                                                            Case "anno"
+                                                                                                z.edAnno.Text = "2023"
+                                                                                                z.edAnno_ValidatedAndChanged(z.edAnno, EventArgs.Empty)
+                                                                                                Assert.Equal(0, z.dcZoom.Count)
+                                                                                                z.edAnno.Text = "2024"
+                                                                                                z.edAnno_ValidatedAndChanged(z.edAnno, EventArgs.Empty)
+                                                                                            Case "descr"
+                                                                                                z.edDescr.Text = strDescr
+                                                                                                z.eddescr_ValidatedAndChanged(z.edDescr, EventArgs.Empty)
+                                                                                        End Select
+                                                                                        nElenco = z.dcZoom.Count
+                                                                                        nScelto = CInt(z.grvZoom.NTSGetCurrentDataRow()("ctt_progr"))
+                                                                                        If strModo = "conferma" Then z.cmdConferma.PerformClick() Else z.grvZoom_DoubleClick(z.grvZoom, EventArgs.Empty)
+                                                                                    End Sub)
+                                                  d.edProgr.Focus()
+                                                  d.FRMCTAPRI_KeyDown(d.edProgr, New KeyEventArgs(Keys.F5))
+                                                  If d.Visible Then d.cmdAnnulla.PerformClick()
+                                              End Sub)
+            f.tlbApri.PerformClick()
+            Assert.Empty(Ambiente.ErroriDialogo)
+            Assert.True(If(strModo = "descr", nElenco = 1, nElenco >= 1))
+            If strModo = "descr" Then Assert.Equal(nProgr, nScelto)
+            Assert.Equal(nScelto, CInt(f.dsGest.Tables("CTTESTATE").Rows(0)("ctt_progr")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditingARowRecalculatesAndSaveKeepsIt()
+        Using f As FRMCTGEST = amb.Finestra()
+            Apri(f, nProgr)
+            Dim g As DataGridView = f.grRighe.Grid
+            g.Focus()
+            g.CurrentCell = g.Rows(0).Cells("ctr_ivaesig")
+            g.BeginEdit(True)
+            g.CurrentCell.Value = "5000"
+            g.EndEdit()
+            f.grRighe_Leave(f.grRighe, EventArgs.Empty)
+            Dim r As DataRow = Righe(f).Rows(0)
+            Assert.Equal(5000D - CDec(r("ctr_ivadetr")), CDec(r("ctr_ivadovuta")))
+            Assert.Equal(CDec(r("ctr_ivadovuta")) - CDec(r("ctr_credprec")) + CDec(r("ctr_debprec")) + CDec(r("ctr_interdov")) - CDec(r("ctr_accdov")) - CDec(r("ctr_credimposta")) - CDec(r("ctr_credannoprec")) - CDec(r("ctr_versautoue")),
+                         CDec(r("ctr_impvers")) - CDec(r("ctr_impcred")))
+            f.tlbSalva.PerformClick()
+            Assert.Equal(5000D, CDec(amb.Valore("SELECT ctr_ivaesig FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_mese = 1 AND ctr_progr = " & nProgr)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HeaderChecksRefuseSaveWithTheirMessages()
+        Using f As FRMCTGEST = amb.Finestra()
+            Apri(f, nProgr)
+            f.dsGest.Tables("CTTESTATE").Rows(0)("ctt_codfis") = ""
+            Assert.False(f.Salva(False))
+            Assert.Contains(amb.Messaggi, Function(m) m.StartsWith("Il codice fiscale è un campo obbligatorio."))
+            Assert.Equal(".", f.dsGest.Tables("CTTESTATE").Rows(0)("ctt_codfis"))
+            f.dsGest.Tables("CTTESTATE").Rows(0)("ctt_codfis") = "01234567897"
+            f.dsGest.Tables("CTTESTATE").Rows(0)("ctt_ultmese") = 7
+            Assert.Contains(amb.Messaggi, Function(m) m.StartsWith("Se la comunicazione si riferisce al primo trimestre, 'Ultimo mese'"))
+            Assert.Equal(0, CInt(f.dsGest.Tables("CTTESTATE").Rows(0)("ctt_ultmese")))
+            f.tlbRipristina.PerformClick()
+            Assert.False(f.dsGest.HasChanges())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RowCommandsAndDeleteOfTheCommunication()
+        Using f As FRMCTGEST = amb.Finestra()
+            Apri(f, nProgr)
+            f.grRighe.Grid.Focus()
+            f.grRighe.Grid.CurrentCell = f.grRighe.Grid.Rows(1).Cells("ctr_mese")
+            f.tlbRecordCancella.PerformClick()
+            Assert.Equal(2, Righe(f).Rows.Count)
+            Assert.Equal({1, 2}, Righe(f).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ctr_modulo"))).ToArray)
+            Assert.Equal({1, 3}, Righe(f).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ctr_mese"))).ToArray)
+            Assert.Equal(2L, CLng(amb.Valore("SELECT COUNT(*) FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_progr = " & nProgr)))
+
+            Assert.Equal("1,2", amb.Valore("SELECT GROUP_CONCAT(ctr_modulo ORDER BY ctr_modulo) FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_progr = " & nProgr))
+            f.tlbVisParam.PerformClick()
+            Assert.Contains(amb.Messaggi, Function(m) m.StartsWith("PARAMETRI ESTRAZIONE DATI"))
+
+            f.tlbCancella.PerformClick()
+            Assert.Equal(0L, CLng(amb.Valore("SELECT COUNT(*) FROM cttestate WHERE ctt_annoimp = 2024 AND ctt_progr = " & nProgr)))
+            Assert.Equal(0L, CLng(amb.Valore("SELECT COUNT(*) FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_progr = " & nProgr)))
+            Assert.False(f.tlbSalva.Enabled)
+        End Using
+    End Sub
+End Class
