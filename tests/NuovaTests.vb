@@ -5,7 +5,10 @@ Public Class NuovaTests
         Dim amb As New Ambiente
         Using f As FRMCTGEST = amb.Finestra()
             Ambiente.AlDialogo(Of FRMCTNUOV)(Sub(d)
+                                                  ' Typed and left, as a user does: the next free progressive of the year follows.
+                                                  d.edAnno.Focus()
                                                   d.edAnno.Text = "2024"
+                                                  d.edDescr.Focus()
                                                   d.cbPeriodicita.SelectedValue = "M"
                                                   d.ck1Trim.Checked = True
                                                   d.edDescr.Text = "Primo trimestre"
