@@ -31,6 +31,29 @@ Public Class FRM__CHIL
         Return True
     End Function
 
+    ''' <summary>
+    ''' Under X11 without a window manager (bare Xvfb) no window is ever made the active one, so Mono
+    ''' raises no Activated (nor ActivatedFirst) and Form.ActiveForm stays Nothing. A form being shown
+    ''' then does that part of a window manager: it names itself the active window (root property
+    ''' _NET_ACTIVE_WINDOW), which Mono follows.
+    ''' </summary>
+    Protected Overrides Sub OnShown(ByVal e As EventArgs)
+        MyBase.OnShown(e)
+        If Environment.OSVersion.Platform <> PlatformID.Unix Then Exit Sub
+        Dim d As IntPtr = XOpenDisplay(IntPtr.Zero)
+        If d = IntPtr.Zero Then Exit Sub
+        If XGetSelectionOwner(d, XInternAtom(d, "WM_S0", False)) = IntPtr.Zero Then
+            XChangeProperty(d, XDefaultRootWindow(d), XInternAtom(d, "_NET_ACTIVE_WINDOW", False), New IntPtr(33), 32, 0, Handle, 1)
+        End If
+        XCloseDisplay(d)
+    End Sub
+    Private Declare Function XOpenDisplay Lib "libX11" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XCloseDisplay Lib "libX11" (ByVal d As IntPtr) As Integer
+    Private Declare Function XDefaultRootWindow Lib "libX11" (ByVal d As IntPtr) As IntPtr
+    Private Declare Ansi Function XInternAtom Lib "libX11" (ByVal d As IntPtr, ByVal name As String, ByVal onlyIfExists As Boolean) As IntPtr
+    Private Declare Function XGetSelectionOwner Lib "libX11" (ByVal d As IntPtr, ByVal selection As IntPtr) As IntPtr
+    Private Declare Function XChangeProperty Lib "libX11" (ByVal d As IntPtr, ByVal w As IntPtr, ByVal prop As IntPtr, ByVal type As IntPtr, ByVal format As Integer, ByVal mode As Integer, ByRef data As IntPtr, ByVal n As Integer) As Integer
+
     Protected Overrides Sub OnActivated(ByVal e As EventArgs)
         MyBase.OnActivated(e)
         If bActivated Then Exit Sub
