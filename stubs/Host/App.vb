@@ -177,7 +177,7 @@ Public Class CLE__MENU
         End Get
     End Property
 
-    ''' <summary>A setting of a program, from the host's settings file (user settings first, then the default).</summary>
+    ''' <summary>A setting of a program, from the module's settings file, else the host's settings (key prog\sez\subsez\key), else the default.</summary>
     Public Function GetSettingBus(ByVal strProg As String, ByVal strSez As String, ByVal strSubSez As String, ByVal strKey As String, ByVal strDefault As String, ByVal strUser As String, ByVal strDefault2 As String) As String
         Dim strName As String = strProg & "\" & strSez & "\" & strSubSez & "\" & strKey & "="
         If File.Exists(SettingsFile) Then
@@ -185,7 +185,7 @@ Public Class CLE__MENU
                 If l.StartsWith(strName, StringComparison.OrdinalIgnoreCase) Then Return l.Substring(strName.Length)
             Next
         End If
-        Return strDefault
+        Return App.Setting(strName.TrimEnd("="c), strDefault)
     End Function
 
     Public Function SaveSettingBus(ByVal strProg As String, ByVal strSez As String, ByVal strSubSez As String, ByVal strKey As String, ByVal strValue As String, ByVal strUser As String, ByVal strTipo As String, ByVal strDefault As String, ByVal strPar1 As String) As Boolean
