@@ -104,3 +104,17 @@ Public Class LiveUpdateTests
         Return ""
     End Function
 End Class
+
+''' <summary>Job 11: Guida sends F1 to the main window, which opens the program's help (setting HelpFile).</summary>
+Public Class GuidaTests
+    <Fact>
+    Public Sub GuidaOpensHelpFile()
+        Dim amb As New Ambiente
+        Dim strAperto As String = LiveUpdateTests.Apertura(amb)
+        amb.oApp.Settings("HelpFile") = Path.Combine(amb.Cartella, "guida.html")
+        Using f As FRMCTGEST = LiveUpdateTests.Apri(amb, 9)
+            f.tlbGuida.PerformClick()
+            Assert.Equal(Path.Combine(amb.Cartella, "guida.html"), LiveUpdateTests.Aperto(strAperto))
+        End Using
+    End Sub
+End Class

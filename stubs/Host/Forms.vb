@@ -71,6 +71,11 @@ Public Class FRM__CHIL
         MyBase.OnKeyDown(e)
     End Sub
 
+    ''' <summary>A key pressed on the form, for the SendKeys stand-in.</summary>
+    Friend Sub PremiTasto(ByVal k As Keys)
+        OnKeyDown(New KeyEventArgs(k))
+    End Sub
+
     ''' <summary>Shows what the entity says: a plain message, MSG_INFO, MSG_YESNO (answer in RetValue "SI"/"NO").</summary>
     Public Overridable Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As NTSEventArgs)
         oLastSender = sender
