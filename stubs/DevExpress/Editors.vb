@@ -172,6 +172,15 @@ Namespace Global.DevExpress.XtraEditors
         Public ReadOnly Property AppearanceCaption As New DevExpress.Utils.AppearanceObject
         Public Property BorderStyle As DevExpress.XtraEditors.Controls.BorderStyles
         Public Property ShowCaption As Boolean = True
+        ''' <summary>The caption is drawn only when ShowCaption is on.</summary>
+        Public Overrides Property Text As String
+            Get
+                Return If(ShowCaption, MyBase.Text, "")
+            End Get
+            Set(value As String)
+                MyBase.Text = value
+            End Set
+        End Property
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
         Public Sub EndInit() Implements ISupportInitialize.EndInit

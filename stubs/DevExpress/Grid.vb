@@ -127,12 +127,12 @@ Namespace Global.DevExpress.XtraGrid.Columns
             Dim c As DataGridViewColumn
             Select Case Kind
                 Case ColumnKind.Check
-                    Dim k As New DataGridViewCheckBoxColumn
+                    Dim k As New DataGridViewCheckBoxColumn With {.CellTemplate = New CheckCell}
                     k.TrueValue = CheckedValue
                     k.FalseValue = UncheckedValue
                     c = k
                 Case ColumnKind.Combo
-                    Dim k As New DataGridViewComboBoxColumn
+                    Dim k As New DataGridViewComboBoxColumn With {.CellTemplate = New ComboCell}
                     k.DataSource = ComboSource
                     k.DisplayMember = ComboDisplay
                     k.ValueMember = ComboValue
@@ -156,6 +156,32 @@ Namespace Global.DevExpress.XtraGrid.Columns
             c.ReadOnly = Not OptionsColumn.AllowEdit OrElse OptionsColumn.ReadOnly OrElse Not Enabled
             c.SortMode = If(OptionsColumn.AllowSort = DevExpress.Utils.DefaultBoolean.False, DataGridViewColumnSortMode.NotSortable, DataGridViewColumnSortMode.Automatic)
             Return c
+        End Function
+    End Class
+
+    ''' <summary>A combo cell shows the text its value has in the list, as the grid's combo does (Mono's shows the value).</summary>
+    Public Class ComboCell
+        Inherits DataGridViewComboBoxCell
+        Protected Overrides Function GetFormattedValue(ByVal value As Object, ByVal rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, ByVal valueTypeConverter As TypeConverter, ByVal formattedValueTypeConverter As TypeConverter, ByVal context As DataGridViewDataErrorContexts) As Object
+            Dim c As DataGridViewComboBoxColumn = TryCast(OwningColumn, DataGridViewComboBoxColumn)
+            Dim dt As DataTable = If(c Is Nothing, Nothing, TryCast(c.DataSource, DataTable))
+            If dt IsNot Nothing AndAlso value IsNot Nothing AndAlso Not IsDBNull(value) Then
+                For Each r As DataRow In dt.Rows
+                    If Convert.ToString(r(c.ValueMember)) = Convert.ToString(value) Then Return Convert.ToString(r(c.DisplayMember))
+                Next
+            End If
+            Return MyBase.GetFormattedValue(value, rowIndex, cellStyle, valueTypeConverter, formattedValueTypeConverter, context)
+        End Function
+    End Class
+
+    ''' <summary>A check cell shows its column's checked value ("S") checked, as the grid's check does (Mono's checks only Boolean values).</summary>
+    Public Class CheckCell
+        Inherits DataGridViewCheckBoxCell
+        Protected Overrides Function GetValue(ByVal rowIndex As Integer) As Object
+            Dim v As Object = MyBase.GetValue(rowIndex)
+            Dim c As DataGridViewCheckBoxColumn = TryCast(OwningColumn, DataGridViewCheckBoxColumn)
+            If c Is Nothing OrElse c.TrueValue Is Nothing OrElse TypeOf v Is Boolean Then Return v
+            Return Object.Equals(v, c.TrueValue)
         End Function
     End Class
 

@@ -392,6 +392,12 @@ Public Class NTSComboBox
         ValueMember = strValue
         DataSource = dt
     End Sub
+
+    ''' <summary>A list bound without its value column yet has no value: no change is told until it has.</summary>
+    Protected Overrides Sub OnSelectedValueChanged(ByVal e As EventArgs)
+        If DataSource IsNot Nothing AndAlso ValueMember = "" Then Exit Sub
+        MyBase.OnSelectedValueChanged(e)
+    End Sub
 End Class
 
 Public Class NTSOpenFileDialog
