@@ -164,7 +164,7 @@ Public Class CLE__MENU
     Public Property oCleComm As Object
     ''' <summary>The programs started through RunChild, for the host's log.</summary>
     Public ReadOnly Property ChildAvviati As New List(Of String)
-    ''' <summary>The window that stands for the host's other programs; the launcher shows it.</summary>
+    ''' <summary>When set, it takes the programs started through RunChild in place of their stand-in window (tests).</summary>
     Public Property ChildHandler As Action(Of String, String)
 
     Public Sub New(ByVal oApp As CLE__APP)
@@ -208,9 +208,50 @@ Public Class CLE__MENU
     ''' <summary>Starts another program of the host with its parameters; here its stand-in window shows them.</summary>
     Public Function RunChild(ByVal strNomProg As String, ByVal strClass As String, ByVal strTitolo As String, ByVal strDitta As String, ByVal strPar1 As String, ByVal strPar2 As String, ByVal oPar As Object, ByVal strParam As String, ByVal bModal As Boolean, ByVal bRicarica As Boolean) As Boolean
         ChildAvviati.Add(strNomProg & " " & strParam)
-        If ChildHandler IsNot Nothing Then ChildHandler.Invoke(strNomProg, strParam)
+        If ChildHandler IsNot Nothing Then
+            ChildHandler.Invoke(strNomProg, strParam)
+            Return True
+        End If
+        Dim f As New FRMCHILD(App, strNomProg, strTitolo, strDitta, strParam)
+        If bModal Then
+            f.ShowDialog()
+            f.Dispose()
+        Else
+            f.Show()
+        End If
         Return True
     End Function
+End Class
+
+''' <summary>
+''' Stands in for the host's other programs started through RunChild: a plain window with the
+''' program asked for and its parameters; "APRI;date;number" (the journal program) also lists
+''' that entry's VAT rows from MOVIVA.
+''' </summary>
+Public Class FRMCHILD
+    Inherits Form
+
+    Public ReadOnly grMovimenti As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False}
+
+    Public Sub New(ByVal oApp As CLE__APP, ByVal strNomProg As String, ByVal strTitolo As String, ByVal strDitta As String, ByVal strParam As String)
+        Text = strTitolo & " (" & strNomProg & ")"
+        Size = New Size(900, 300)
+        StartPosition = FormStartPosition.CenterScreen
+        Controls.Add(grMovimenti)
+        Controls.Add(New Label With {.Dock = DockStyle.Top, .Height = 24, .Text = "Programma " & strNomProg & ", ditta " & strDitta & ", parametri: " & strParam})
+        Dim v As String() = strParam.Split(";"c)
+        If v.Length < 3 OrElse v(0) <> "APRI" Then Exit Sub
+        Dim dt As New DataTable
+        Using cn As New MySqlConnector.MySqlConnection(oApp.Db.ConnectionString)
+            Using cmd As New MySqlConnector.MySqlCommand("SELECT * FROM moviva WHERE codditt = @ditta AND mi_datreg = @datreg AND mi_numreg = @numreg ORDER BY mi_codiva", cn)
+                cmd.Parameters.AddWithValue("@ditta", strDitta)
+                cmd.Parameters.AddWithValue("@datreg", Date.Parse(v(1)))
+                cmd.Parameters.AddWithValue("@numreg", Integer.Parse(v(2)))
+                Call New MySqlConnector.MySqlDataAdapter(cmd).Fill(dt)
+            End Using
+        End Using
+        grMovimenti.DataSource = dt
+    End Sub
 End Class
 
 ''' <summary>The parameters one program hands another.</summary>
