@@ -429,6 +429,8 @@ Partial Public Class CLECTGEST
             If ds.Tables("TABLIPE").Columns.Contains("xx_ivadetr") = False Then
                 ds.Tables("TABLIPE").Columns.Add("xx_ivadetr", GetType(Decimal))
             End If
+            ' The grid's quarter column, shown for the quarterly print (tb_lipemese is the quarter's last month).
+            ds.Tables("TABLIPE").Columns.Add("xx_trimestre", GetType(Integer))
 
             For Each oRow As DataRow In ds.Tables("TABLIPE").Rows
                 dIvaEsig = 0
@@ -453,6 +455,7 @@ Partial Public Class CLECTGEST
                 ' Serve per ordinare le colonne
                 oRow.Item("xx_ivaesig") = dIvaEsig
                 oRow.Item("xx_ivadetr") = dIvaDetr
+                oRow.Item("xx_trimestre") = (NTSCInt(oRow.Item("tb_lipemese")) + 2) \ 3
             Next
 
             Return True

@@ -475,6 +475,7 @@ Partial Class FRMCTSTOT
         Me.mi3_datreg.AppearanceCell.TextOptions.WordWrap = DevExpress.Utils.WordWrap.Wrap
         Me.mi3_datreg.Caption = "Data reg."
         Me.mi3_datreg.Enabled = True
+        Me.mi3_datreg.FieldName = "mi3_datreg"
         Me.mi3_datreg.FilterMode = DevExpress.XtraGrid.ColumnFilterMode.DisplayText
         Me.mi3_datreg.Name = "mi3_datreg"
         Me.mi3_datreg.Visible = True
