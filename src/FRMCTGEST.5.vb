@@ -62,7 +62,10 @@ Partial Public Class FRMCTGEST
         dcRighe.EndEdit()
 
         If oCleGest Is Nothing OrElse Not dsGest.Tables.Contains("CTTESTATE") Then Return True
-        If Not dsGest.HasChanges() Then Return True
+        ' Values changed through the entity, or rows added or deleted: a bound field that writes
+        ' back the same value is no change.
+        If Not (oCleGest.bTestataHasChanges OrElse oCleGest.bRigheHasChanges _
+                OrElse dsGest.GetChanges(DataRowState.Added Or DataRowState.Deleted) IsNot Nothing) Then Return True
 
         If bRichiestaConferma Then
             If oApp.MsgBoxInfoYesNo_DefYes(oApp.Tr(Me, 131352000000000001, "Salvare le modifiche apportate alla comunicazione?")) = Windows.Forms.DialogResult.No Then

@@ -111,6 +111,16 @@ Public Class ApriTests
             Assert.Equal(0, CInt(f.dsGest.Tables("CTTESTATE").Rows(0)("ctt_ultmese")))
             f.tlbRipristina.PerformClick()
             Assert.False(f.dsGest.HasChanges())
+
+            ' Esci asks to save pending changes and stays open when the save fails.
+            f.dsGest.Tables("CTTESTATE").Rows(0)("ctt_pariva") = ""
+            amb.Messaggi.Clear()
+            f.tlbEsci.PerformClick()
+            Assert.True(f.Visible)
+            Assert.Equal({"Salvare le modifiche apportate alla comunicazione?", "La partita IVA è un campo obbligatorio." & vbCrLf & "Verrà indicato 'AAAAAAAAAAA' come valore di default provvisorio."}, amb.Messaggi)
+            amb.Risposte.Enqueue(MsgBoxResult.No)
+            f.tlbEsci.PerformClick()
+            Assert.False(f.Visible)
         End Using
     End Sub
 

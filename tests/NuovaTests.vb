@@ -23,11 +23,53 @@ Public Class NuovaTests
             Assert.True(f.tlbSalva.Enabled, String.Join(vbLf, amb.Messaggi))
             Assert.Equal(3, f.grRighe.Grid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
             Assert.Equal("Primo trimestre", f.edCtt_descr.Text)
+            Assert.Equal("RSSMRA80A01H501U", amb.oMenu.GetSettingBus("BSCTGEST", "RECENT", ".", amb.oApp.Db.Nome & "_CodFisDich", "", " ", ""))
             f.tlbSalva.PerformClick()
             Dim nProgr As Integer = f.oCleGest.nProgr
             Assert.Equal(3L, CLng(amb.Valore("SELECT COUNT(*) FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_progr = " & nProgr)))
             Assert.Equal(15000D, CDec(amb.Valore("SELECT ctr_totoperatt FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_mese = 1 AND ctr_progr = " & nProgr)))
             Assert.Equal("Primo trimestre", amb.Valore("SELECT ctt_descr FROM cttestate WHERE ctt_annoimp = 2024 AND ctt_progr = " & nProgr))
+        End Using
+    End Sub
+End Class
+
+''' <summary>The rules the new communication rests on: periodicity and quarter, merge, refusals.</summary>
+Public Class ElaboraTests
+    <Theory>
+    <InlineData("T", 1, False, "0/1:25000/8000")>
+    <InlineData("E", 1, False, "1/0:15000/6000;2/0:9000/13500;3/0:17000/5300;0/1:25000/8000")>
+    <InlineData("E", 1, True, "1/0:15000/6000;2/0:9000/13500;3/1:42000/13300")>
+    <InlineData("E", 4, True, "10/0:9000/4000;11/0:6000/9000;12/5:20000/5000")>
+    <InlineData("M", 2, False, "Non esistono dati da elaborare, impossibile proseguire.")>
+    <InlineData("M", 3, False, "Tra le liquidazioni estratte, ce n'è almeno una da rielaborare (M/7). Impossibile procedere.")>
+    Public Sub PeriodAndMergeGiveTheRows(ByVal strPeriodicita As String, ByVal nTrimestre As Integer, ByVal bAccorpa As Boolean, ByVal strAtteso As String)
+        Dim amb As New Ambiente
+        Dim ent As CLECTGEST = amb.Entita()
+        ent.bAccorpaMeseTrim = bAccorpa
+        Dim ds As New DataSet
+        Dim bOk As Boolean = amb.NuovaComunicazione(ent, ds, 2024, strPeriodicita, nTrimestre, False)
+        Dim righe As String = If(ds.Tables.Contains("CTRIGHE"), String.Join(";", ds.Tables("CTRIGHE").Rows.Cast(Of DataRow).Select(Function(r) r("ctr_mese").ToString & "/" & r("ctr_trimestre").ToString & ":" & CDec(r("ctr_totoperatt")).ToString("0") & "/" & CDec(r("ctr_totoperpass")).ToString("0"))), "")
+        Assert.Equal(strAtteso, If(bOk, righe, String.Join("|", amb.Messaggi)))
+    End Sub
+End Class
+
+Public Class DialogoNuovaTests
+    <Fact>
+    Public Sub YearOutsideRangeOrNoQuarterIsRefused()
+        Dim amb As New Ambiente
+        Dim ent As CLECTGEST = amb.Entita()
+        Using d As New FRMCTNUOV
+            d.Init(amb.oMenu, Nothing, "DEMO")
+            d.InitEntity(ent)
+            d.Show()
+            d.edAnno.Text = "2016"
+            d.ck1Trim.Checked = True
+            Assert.False(d.DatiOK())
+            d.edAnno.Text = "2024"
+            d.ck1Trim.Checked = False
+            Assert.False(d.DatiOK())
+            Assert.Equal("L'anno di elaborazione deve essere compreso tra 2017 e 2025." & vbCrLf & "Impossibile proseguire.", amb.Messaggi(0))
+            Assert.Equal(2, amb.Messaggi.Count)
         End Using
     End Sub
 End Class
