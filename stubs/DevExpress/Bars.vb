@@ -175,7 +175,8 @@ Namespace Global.DevExpress.XtraBars
         Friend ToolStrip As ToolStrip
 
         Friend Function CreateToolStrip() As ToolStrip
-            ToolStrip = New ToolStrip With {.Name = BarName, .Text = Text, .GripStyle = ToolStripGripStyle.Hidden, .Dock = System.Windows.Forms.DockStyle.Fill}
+            ' Flow layout wraps the items that don't fit on one line, so every command stays in view.
+            ToolStrip = New ToolStrip With {.Name = BarName, .Text = Text, .GripStyle = ToolStripGripStyle.Hidden, .Dock = System.Windows.Forms.DockStyle.Top, .LayoutStyle = ToolStripLayoutStyle.Flow}
             For Each l In LinksPersistInfo
                 If l.BeginGroup Then ToolStrip.Items.Add(New ToolStripSeparator)
                 ToolStrip.Items.Add(l.Item.CreateToolItem(False))
@@ -234,7 +235,8 @@ Namespace Global.DevExpress.XtraBars
             For Each b In Bars
                 Dim ts As ToolStrip = b.CreateToolStrip()
                 dock.Controls.Add(ts)
-                dock.Height = ts.PreferredSize.Height
+                AddHandler ts.SizeChanged, Sub(o, e) dock.Height = ts.Height
+                dock.Height = ts.Height
             Next
         End Sub
     End Class
