@@ -29,6 +29,17 @@ Public Class ApriTests
     <Fact>
     Public Sub OpenByKeyRefusesWrongKeyAndSetsQuarter()
         Using f As FRMCTGEST = amb.Finestra()
+            Dim strAnno As String = ""
+            Ambiente.AlDialogo(Of FRMCTAPRI)(Sub(d)
+                                                  d.edAnno.Focus()
+                                                  d.edAnno.Text = "2030"
+                                                  d.edProgr.Focus()
+                                                  strAnno = d.edAnno.Text
+                                                  d.cmdAnnulla.PerformClick()
+                                              End Sub)
+            f.tlbApri.PerformClick()
+            Assert.Equal("2025", strAnno)
+            Assert.Contains("E' possibile indicare solo un anno compreso tra 2017 e 2025.", amb.Messaggi)
             Apri(f, 999)
             Assert.Contains("Elaborazione inesistente.", amb.Messaggi)
             Assert.False(f.tlbSalva.Enabled)
