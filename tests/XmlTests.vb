@@ -176,6 +176,7 @@ Public Class XmlTests
                     Assert.Contains("Non è stato però possibile inviare il file xml via e-mail all'indirizzo '" & strDest & "'", strEsito)
                 Next
                 Assert.True(f.ckCtt_prodef.Enabled)
+                Assert.EndsWith(".xml", f.edCtt_nomefile.Text)
 
                 amb.oApp.Settings("MailPickupDir") = Path.Combine(amb.Cartella, "mail")
                 amb.Messaggi.Clear()

@@ -99,7 +99,19 @@ Public Class FRM__CHIL
                 e.RetValue = If(oApp.MsgBoxInfoYesNo_DefYes(e.Message) = DialogResult.Yes, "SI", "NO")
             Case "MSG_NOYES"
                 e.RetValue = If(oApp.MsgBoxInfoYesNo_DefNo(e.Message) = DialogResult.Yes, "SI", "NO")
+            Case "GRIAGG"
+                ' The entity changed a value: the bound fields show it.
+                AggiornaCampi(Me)
         End Select
+    End Sub
+
+    Private Sub AggiornaCampi(ByVal ctl As Control)
+        For Each b As Binding In ctl.DataBindings
+            If Not ctl.Focused Then b.ReadValue()
+        Next
+        For Each c As Control In ctl.Controls
+            AggiornaCampi(c)
+        Next
     End Sub
 
     ''' <summary>True when the event being handled is for this window: it is not closed.</summary>
