@@ -140,6 +140,12 @@ Public Class ApriTests
         Using f As FRMCTGEST = amb.Finestra()
             Apri(f, nProgr)
             f.grRighe.Grid.Focus()
+            f.tlbRecordNuovo.PerformClick()
+            Assert.Equal(4, f.dcRighe.Count)
+            Assert.Equal(nProgr, CInt(Righe(f).Rows(3)("ctr_progr")))
+            f.tlbRecordRipristina.PerformClick()
+            Assert.Equal(3, f.dcRighe.Count)
+
             f.grRighe.Grid.CurrentCell = f.grRighe.Grid.Rows(1).Cells("ctr_mese")
             f.tlbRecordCancella.PerformClick()
             Assert.Equal(2, Righe(f).Rows.Count)

@@ -526,7 +526,9 @@ Public Class NTSGridView
     Public Function NTSNuovo(ByVal strPar As String) As Boolean
         If Not Enabled OrElse Not NTSAllowInsert OrElse Sorgente Is Nothing Then Return False
         CloseEditor()
-        Sorgente.AddNew()
+        ' The new row joins the table at once, with the columns' defaults.
+        Dim v As DataRowView = TryCast(Sorgente.AddNew(), DataRowView)
+        If v IsNot Nothing Then v.EndEdit()
         Sorgente.EndEdit()
         Sorgente.MoveLast()
         Grid.Focus()
