@@ -96,7 +96,12 @@ Public Class ApriTests
             g.Focus()
             g.CurrentCell = g.Rows(0).Cells("ctr_ivaesig")
             g.BeginEdit(True)
-            g.CurrentCell.Value = "5000"
+            g.EditingControl.Text = "5000"
+            g.EndEdit()
+            g.CurrentCell = g.Rows(0).Cells("ctr_subforn")
+            g.BeginEdit(True)
+            CType(g.CurrentCell, IDataGridViewEditingCell).EditingCellFormattedValue = True
+            g.NotifyCurrentCellDirty(True)
             g.EndEdit()
             f.grRighe_Leave(f.grRighe, EventArgs.Empty)
             Dim r As DataRow = Righe(f).Rows(0)
@@ -105,6 +110,7 @@ Public Class ApriTests
                          CDec(r("ctr_impvers")) - CDec(r("ctr_impcred")))
             f.tlbSalva.PerformClick()
             Assert.Equal(5000D, CDec(amb.Valore("SELECT ctr_ivaesig FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_mese = 1 AND ctr_progr = " & nProgr)))
+            Assert.Equal("S", amb.Valore("SELECT ctr_subforn FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_mese = 1 AND ctr_progr = " & nProgr))
         End Using
     End Sub
 

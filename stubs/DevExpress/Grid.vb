@@ -183,6 +183,13 @@ Namespace Global.DevExpress.XtraGrid.Columns
             If c Is Nothing OrElse c.TrueValue Is Nothing OrElse TypeOf v Is Boolean Then Return v
             Return Object.Equals(v, c.TrueValue)
         End Function
+
+        ''' <summary>A toggled check writes the column's checked or unchecked value ("S"/"N"), not the Boolean.</summary>
+        Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, ByVal formattedValueTypeConverter As TypeConverter, ByVal valueTypeConverter As TypeConverter) As Object
+            Dim c As DataGridViewCheckBoxColumn = TryCast(OwningColumn, DataGridViewCheckBoxColumn)
+            If c IsNot Nothing AndAlso c.TrueValue IsNot Nothing AndAlso TypeOf formattedValue Is Boolean Then Return If(CBool(formattedValue), c.TrueValue, c.FalseValue)
+            Return MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter)
+        End Function
     End Class
 
     Public Class GridColumnCollection
