@@ -66,10 +66,21 @@ Public Class DialogoNuovaTests
             d.ck1Trim.Checked = True
             Assert.False(d.DatiOK())
             d.edAnno.Text = "2024"
+            d.edDescr.Text = "Controllo codici"
             d.ck1Trim.Checked = False
             Assert.False(d.DatiOK())
             Assert.Equal("L'anno di elaborazione deve essere compreso tra 2017 e 2025." & vbCrLf & "Impossibile proseguire.", amb.Messaggi(0))
-            Assert.Equal(2, amb.Messaggi.Count)
+            Assert.Equal("Indicare un trimestre da elaborare.", amb.Messaggi(1))
+            ' The intermediary's and the declarant's codici fiscali are checked (check character).
+            d.ck1Trim.Checked = True
+            d.ckImpTrasmissione.Checked = True
+            d.edCodFisInter.Text = "RSSMRA80A01H501X"
+            Assert.False(d.DatiOK())
+            Assert.Equal("Attenzione! Il codice fiscale dell'incaricato non è corretto.", amb.Messaggi(2))
+            d.ckImpTrasmissione.Checked = False
+            d.edCodFisDich.Text = "01234567890"
+            Assert.False(d.DatiOK())
+            Assert.Equal("Attenzione! Il codice fiscale del dichiarante non è corretto.", amb.Messaggi(3))
         End Using
     End Sub
 End Class
