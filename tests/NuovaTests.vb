@@ -66,6 +66,9 @@ Public Class DialogoNuovaTests
             d.ck1Trim.Checked = True
             Assert.False(d.DatiOK())
             d.edAnno.Text = "2024"
+            Dim nProgr As Integer
+            Assert.True(ent.GetProgressivo(2024, nProgr))
+            d.edProgr.Text = nProgr.ToString
             d.edDescr.Text = "Controllo codici"
             d.ck1Trim.Checked = False
             Assert.False(d.DatiOK())
