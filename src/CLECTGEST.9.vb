@@ -49,6 +49,7 @@ Partial Public Class CLECTGEST
             ' Each run reports its own outcome, not an earlier run's.
             bInvioOK1 = True
             bInvioOK2 = True
+            bPDFOK = True
 
             ' When compressing, the attachments are the .zip names in place of the .xml ones.
             If bComprimiXml = True Then
