@@ -25,12 +25,6 @@ Namespace Global.DevExpress.XtraBars
         CaptionInMenu
         CaptionGlyph
     End Enum
-    Public Enum BarItemVisibility
-        Always
-        Never
-        OnlyInCustomizing
-        OnlyInRuntime
-    End Enum
 
     Public Class ItemClickEventArgs
         Inherits EventArgs
@@ -55,7 +49,6 @@ Namespace Global.DevExpress.XtraBars
         Public Property Glyph As Image
         Public Property ItemShortcut As BarShortcut
         Public Property PaintStyle As BarItemPaintStyle
-        Public Property Tag As Object
         Public Event ItemClick As ItemClickEventHandler
         Friend ToolItem As ToolStripItem
         Private _caption As String = ""
@@ -89,14 +82,6 @@ Namespace Global.DevExpress.XtraBars
                 If ToolItem IsNot Nothing Then ToolItem.Visible = value
             End Set
         End Property
-        Public Property Visibility As BarItemVisibility
-            Get
-                Return If(_visible, BarItemVisibility.Always, BarItemVisibility.Never)
-            End Get
-            Set(value As BarItemVisibility)
-                Visible = value <> BarItemVisibility.Never
-            End Set
-        End Property
 
         ''' <summary>Raises ItemClick, as a click on the item does.</summary>
         Public Sub PerformClick()
@@ -118,10 +103,6 @@ Namespace Global.DevExpress.XtraBars
 
     Public Class BarButtonItem
         Inherits BarItem
-    End Class
-
-    Public Class BarLargeButtonItem
-        Inherits BarButtonItem
     End Class
 
     Public Class LinkPersistInfo

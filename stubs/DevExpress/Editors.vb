@@ -169,7 +169,6 @@ Namespace Global.DevExpress.XtraEditors
         Inherits GroupBox
         Implements ISupportInitialize
         Public ReadOnly Property Appearance As New DevExpress.Utils.AppearanceObject
-        Public ReadOnly Property AppearanceCaption As New DevExpress.Utils.AppearanceObject
         Public Property BorderStyle As DevExpress.XtraEditors.Controls.BorderStyles
         Public Property ShowCaption As Boolean = True
         ''' <summary>The caption is drawn only when ShowCaption is on.</summary>

@@ -116,9 +116,6 @@ Public Class CLE__APP
     Public Function MsgBoxInfoYesNo_DefNo(ByVal strMsg As String) As DialogResult
         Return If(Messaggio(strMsg, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes, DialogResult.Yes, DialogResult.No)
     End Function
-    Public Function MsgBoxInfoYesNo(ByVal strMsg As String) As DialogResult
-        Return MsgBoxInfoYesNo_DefYes(strMsg)
-    End Function
 
     ''' <summary>
     ''' Checks an Italian codice fiscale or partita IVA: nTipo 1 partita IVA, 2 codice fiscale of a
@@ -163,8 +160,6 @@ End Class
 Public Class CLE__MENU
     Public Property App As CLE__APP
     Public Property oCleComm As Object
-    ''' <summary>The programs started through RunChild, for the host's log.</summary>
-    Public ReadOnly Property ChildAvviati As New List(Of String)
     ''' <summary>When set, it takes the programs started through RunChild in place of their stand-in window (tests).</summary>
     Public Property ChildHandler As Action(Of String, String)
 
@@ -208,7 +203,6 @@ Public Class CLE__MENU
 
     ''' <summary>Starts another program of the host with its parameters; here its stand-in window shows them.</summary>
     Public Function RunChild(ByVal strNomProg As String, ByVal strClass As String, ByVal strTitolo As String, ByVal strDitta As String, ByVal strPar1 As String, ByVal strPar2 As String, ByVal oPar As Object, ByVal strParam As String, ByVal bModal As Boolean, ByVal bRicarica As Boolean) As Boolean
-        ChildAvviati.Add(strNomProg & " " & strParam)
         If ChildHandler IsNot Nothing Then
             ChildHandler.Invoke(strNomProg, strParam)
             Return True

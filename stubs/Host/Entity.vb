@@ -14,7 +14,6 @@ Public Class CLE__BASE
     Public strNomeTabella As String = ""
     Public strDittaCorrente As String = ""
     Public dsShared As DataSet
-    Public bHasChanges As Boolean
     Public strPrevCelValue As String = ""
 
     Public Event RemoteEvent As NTSEventHandler

@@ -15,7 +15,6 @@ Public Class FRM__CHIL
     Public NTSScript As INT__SCRIPT
     Public dttSmartArt As New DataTable
     Private bActivated As Boolean
-    Private oLastSender As Object
     Private bChiuso As Boolean
 
     ''' <summary>Raised once, the first time the form is activated.</summary>
@@ -89,7 +88,6 @@ Public Class FRM__CHIL
     ''' </summary>
     Public Overridable Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As NTSEventArgs)
         If bChiuso OrElse IsDisposed Then Exit Sub
-        oLastSender = sender
         Select Case e.TipoEvento.ToUpperInvariant
             Case ""
                 oApp.MsgBoxErr(e.Message)
@@ -97,8 +95,6 @@ Public Class FRM__CHIL
                 oApp.MsgBoxInfo(e.Message)
             Case "MSG_YESNO"
                 e.RetValue = If(oApp.MsgBoxInfoYesNo_DefYes(e.Message) = DialogResult.Yes, "SI", "NO")
-            Case "MSG_NOYES"
-                e.RetValue = If(oApp.MsgBoxInfoYesNo_DefNo(e.Message) = DialogResult.Yes, "SI", "NO")
             Case "GRIAGG"
                 ' The entity changed a value: the bound fields show it.
                 AggiornaCampi(Me)

@@ -30,10 +30,6 @@ Public Module CLN__STD
         End Try
     End Function
 
-    Public Function NTSCDbl(ByVal v As Object) As Double
-        Return CDbl(NTSCDec(v))
-    End Function
-
     Public Function NTSCInt(ByVal v As Object) As Integer
         Return CInt(Math.Truncate(NTSCDec(v)))
     End Function
