@@ -237,7 +237,6 @@ Public Class CLDCTGEST
                 End If
             End If
             ' These columns are checked and added also when CTRIGHE has just been created.
-            If True Then
                 For Each strCampo As String In {"ctr_opstraor", "ctr_metodo"}
                     strSQL = " SELECT sys.columns.* " &
                              " FROM sys.objects INNER JOIN sys.columns ON sys.objects.object_id = sys.columns.object_id " &
@@ -265,7 +264,6 @@ Public Class CLDCTGEST
                         End If
                     End If
                 Next
-            End If
 
             strSQL = " select ot_order from ordertbl where ot_nometab = 'CTRIGHE'"
             rec = OpenRecordset(strSQL)
