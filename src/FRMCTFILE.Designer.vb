@@ -2,6 +2,13 @@
 Partial Class FRMCTFILE
     Inherits FRM__CHIL
 
+    ' The controls are built once, by Init: without this constructor the compiler would add one
+    ' that builds them too.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

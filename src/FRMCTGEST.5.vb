@@ -12,7 +12,11 @@ Partial Public Class FRMCTGEST
         DOPO_APRI = 1
     End Enum
 
+    ''' <summary>The state the window was last set to.</summary>
+    Private nStatoCorrente As enumStato
+
     Public Overridable Sub SetStato(ByVal nStato As enumStato)
+        nStatoCorrente = nStato
         Dim bAperto As Boolean = (nStato = enumStato.DOPO_APRI)
 
         If Not bAperto Then
@@ -61,7 +65,8 @@ Partial Public Class FRMCTGEST
         dcTestate.EndEdit()
         dcRighe.EndEdit()
 
-        If oCleGest Is Nothing OrElse Not dsGest.Tables.Contains("CTTESTATE") Then Return True
+        ' An empty window has nothing to save, even when a refused Nuovo left a header in dsGest.
+        If oCleGest Is Nothing OrElse nStatoCorrente = enumStato.VUOTO OrElse Not dsGest.Tables.Contains("CTTESTATE") Then Return True
         ' Values changed through the entity, or rows added or deleted: a bound field that writes
         ' back the same value is no change.
         If Not (oCleGest.bTestataHasChanges OrElse oCleGest.bRigheHasChanges _

@@ -14,7 +14,7 @@ Namespace Global.DevExpress.XtraGrid
         Inherits UserControl
         Implements ISupportInitialize
 
-        Public ReadOnly Grid As New DataGridView
+        Public ReadOnly Grid As New Griglia
         Public ReadOnly Property ViewCollection As New List(Of DevExpress.XtraGrid.Views.Base.BaseView)
         Public Property MenuManager As Object
         Private _view As DevExpress.XtraGrid.Views.Base.BaseView
@@ -54,9 +54,20 @@ Namespace Global.DevExpress.XtraGrid
             End Set
         End Property
 
+        ''' <summary>
+        ''' The grid has the focus, or is the control its form gives the focus to: after a dialog or
+        ''' message box closes, Mono can leave the focus on no window while the grid is still the
+        ''' form's active control.
+        ''' </summary>
         Public Shadows ReadOnly Property Focused As Boolean
             Get
-                Return ContainsFocus
+                If ContainsFocus Then Return True
+                Dim c As ContainerControl = FindForm()
+                While c IsNot Nothing
+                    If c.ActiveControl Is Me Then Return True
+                    c = TryCast(c.ActiveControl, ContainerControl)
+                End While
+                Return False
             End Get
         End Property
 
@@ -65,6 +76,80 @@ Namespace Global.DevExpress.XtraGrid
         Public Sub EndInit() Implements ISupportInitialize.EndInit
             If _view IsNot Nothing Then _view.BuildColumns()
         End Sub
+    End Class
+
+    ''' <summary>
+    ''' The grid's table, with the new-row line of the grid replaced here: a row joins the data when
+    ''' a value is typed on that line, not when the cursor only passes over it (Mono's grid adds
+    ''' one, and commits it blank, whenever the cursor enters its new-row line).
+    ''' </summary>
+    Public Class Griglia
+        Inherits DataGridView
+        ''' <summary>Depth of current-cell moves: Mono moves the cell again from inside a move.</summary>
+        Private nSpostamenti As Integer
+        ''' <summary>The user's move, the outermost one, goes onto the new-row line.</summary>
+        Private bVersoRigaNuova As Boolean
+        Private bTasto As Boolean
+
+        ''' <summary>
+        ''' The cursor stays on the new-row line it was moved to, while the data's position stays on
+        ''' a row of the data: Mono moves the cursor back to that row from inside the move.
+        ''' </summary>
+        Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+            Dim bNuova As Boolean = rowIndex >= 0 AndAlso rowIndex < Rows.Count AndAlso Rows(rowIndex).IsNewRow
+            If nSpostamenti > 0 AndAlso bVersoRigaNuova AndAlso Not bNuova Then Return True
+            If nSpostamenti = 0 Then bVersoRigaNuova = bNuova
+            nSpostamenti += 1
+            Try
+                Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+            Finally
+                nSpostamenti -= 1
+            End Try
+        End Function
+
+        ''' <summary>Mono adds a row as soon as the cursor enters the new-row line: here a row joins only when a key is typed there.</summary>
+        Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
+        End Sub
+
+        Protected Overrides Function ProcessKeyEventArgs(ByRef m As Message) As Boolean
+            bTasto = True
+            Try
+                Return MyBase.ProcessKeyEventArgs(m)
+            Finally
+                bTasto = False
+            End Try
+        End Function
+
+        ''' <summary>A key typed on the new-row line adds the row, with the columns' defaults, and the edit goes on in it.</summary>
+        Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
+            If e.RowIndex < 0 OrElse Not Rows(e.RowIndex).IsNewRow Then
+                MyBase.OnCellBeginEdit(e)
+                Exit Sub
+            End If
+            e.Cancel = True
+            If Not bTasto OrElse AggiungiRiga() < 0 Then Exit Sub
+            BeginEdit(True)
+        End Sub
+
+        ''' <summary>
+        ''' Adds a row, with the columns' defaults, to the bound table and puts the cursor on it; its
+        ''' grid row, or -1. Through the table, not the binding source: Mono's view tells a row added
+        ''' there twice, and the grid shows it twice.
+        ''' </summary>
+        Public Function AggiungiRiga() As Integer
+            Dim bs As BindingSource = TryCast(DataSource, BindingSource)
+            Dim dv As DataView = If(bs Is Nothing, Nothing, TryCast(bs.List, DataView))
+            If dv Is Nothing Then Return -1
+            EndEdit()
+            bs.EndEdit()
+            Dim r As DataRow = dv.Table.NewRow()
+            dv.Table.Rows.Add(r)
+            Dim n As Integer = bs.List.Cast(Of DataRowView).ToList.FindIndex(Function(v) v.Row Is r)
+            If n < 0 Then Return -1
+            Dim nCol As Integer = If(CurrentCell IsNot Nothing, CurrentCell.ColumnIndex, Columns.Cast(Of DataGridViewColumn).First(Function(c) c.Visible).Index)
+            CurrentCell = Rows(n).Cells(nCol)
+            Return n
+        End Function
     End Class
 End Namespace
 
@@ -310,7 +395,7 @@ Namespace Global.DevExpress.XtraGrid.Views.Grid
             Return False
         End Function
 
-        Public ReadOnly Property Grid As DataGridView
+        Public ReadOnly Property Grid As Griglia
             Get
                 Return GridControl.Grid
             End Get
@@ -329,12 +414,13 @@ Namespace Global.DevExpress.XtraGrid.Views.Grid
             g.AllowUserToDeleteRows = _enabled AndAlso AllowDelete()
             g.AutoSizeColumnsMode = If(OptionsView.ColumnAutoWidth, DataGridViewAutoSizeColumnsMode.Fill, DataGridViewAutoSizeColumnsMode.None)
             g.StandardTab = Not OptionsNavigation.UseTabKey
-            If RowHeight > 0 Then g.RowTemplate.Height = RowHeight
+            ' Mono draws no text in a row lower than its font needs: the row is at least that tall.
+            If RowHeight > 0 Then g.RowTemplate.Height = Math.Max(RowHeight, g.Font.Height + 8)
         End Sub
 
         Public ReadOnly Property Focused As Boolean
             Get
-                Return GridControl IsNot Nothing AndAlso GridControl.ContainsFocus
+                Return GridControl IsNot Nothing AndAlso GridControl.Focused
             End Get
         End Property
 

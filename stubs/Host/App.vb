@@ -79,6 +79,8 @@ Public Class CLE__APP
         NetDir = Cartella("NetDir", strBase)
         ServerDir = Cartella("ServerDir", strBase)
         If Setting("MailPickupDir", "") <> "" Then Settings("MailPickupDir") = Path.GetFullPath(Path.Combine(strBase, Setting("MailPickupDir", "")))
+        ' A help file named relative to the settings file is under its folder; an address stays as it is.
+        If Setting("HelpFile", "") <> "" AndAlso Not Setting("HelpFile", "").Contains("://") Then Settings("HelpFile") = Path.GetFullPath(Path.Combine(strBase, Setting("HelpFile", "")))
     End Sub
 
     Public Function Setting(ByVal strKey As String, ByVal strDefault As String) As String
@@ -101,7 +103,9 @@ Public Class CLE__APP
 
     Public Function Messaggio(ByVal strMsg As String, ByVal style As MsgBoxStyle) As MsgBoxResult
         If MessageHandler IsNot Nothing Then Return MessageHandler.Invoke(strMsg, style)
-        Return MsgBox(strMsg, style, "Comunicazioni liquidazioni IVA")
+        Dim r As MsgBoxResult = MsgBox(strMsg, style, "Comunicazioni liquidazioni IVA")
+        FRM__CHIL.RiattivaUltima()
+        Return r
     End Function
 
     Public Sub MsgBoxErr(ByVal strMsg As String)

@@ -34,21 +34,33 @@ Public Class FRM__CHIL
     Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
         bChiuso = True
         MyBase.OnFormClosed(e)
+        RiattivaUltima(Me)
+    End Sub
+
+    ''' <summary>The window left on top, but escluso, is the active one again: a closed dialog or message box hands it the keys and the focus back.</summary>
+    Friend Shared Sub RiattivaUltima(Optional ByVal escluso As Form = Nothing)
+        Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x IsNot escluso AndAlso x.Visible)
+        If f IsNot Nothing Then NominaAttiva(f)
     End Sub
 
     ''' <summary>
     ''' Under X11 without a window manager (bare Xvfb) no window is ever made the active one, so Mono
-    ''' raises no Activated (nor ActivatedFirst) and Form.ActiveForm stays Nothing. A form being shown
-    ''' then does that part of a window manager: it names itself the active window (root property
-    ''' _NET_ACTIVE_WINDOW), which Mono follows.
+    ''' raises no Activated (nor ActivatedFirst), Form.ActiveForm stays Nothing and keys reach no
+    ''' window. A form being shown, or left on top when another closes, then does that part of a
+    ''' window manager: it is named the active window (root property _NET_ACTIVE_WINDOW), which Mono
+    ''' follows.
     ''' </summary>
     Protected Overrides Sub OnShown(ByVal e As EventArgs)
         MyBase.OnShown(e)
+        NominaAttiva(Me)
+    End Sub
+
+    Private Shared Sub NominaAttiva(ByVal f As Form)
         If Environment.OSVersion.Platform <> PlatformID.Unix Then Exit Sub
         Dim d As IntPtr = XOpenDisplay(IntPtr.Zero)
         If d = IntPtr.Zero Then Exit Sub
         If XGetSelectionOwner(d, XInternAtom(d, "WM_S0", False)) = IntPtr.Zero Then
-            XChangeProperty(d, XDefaultRootWindow(d), XInternAtom(d, "_NET_ACTIVE_WINDOW", False), New IntPtr(33), 32, 0, Handle, 1)
+            XChangeProperty(d, XDefaultRootWindow(d), XInternAtom(d, "_NET_ACTIVE_WINDOW", False), New IntPtr(33), 32, 0, f.Handle, 1)
         End If
         XCloseDisplay(d)
     End Sub
@@ -202,8 +214,11 @@ Public Class FRM__CHIL
             g.EndEdit()
             Dim bs As BindingSource = TryCast(g.DataSource, BindingSource)
             If bs IsNot Nothing Then bs.EndEdit()
-        Else
-            Validate()
+        ElseIf c IsNot Nothing Then
+            ' Mono's ContainerControl.Validate does nothing: the control's value is written to its bindings here.
+            For Each b As Binding In c.DataBindings
+                b.WriteValue()
+            Next
         End If
     End Sub
 End Class
@@ -522,11 +537,7 @@ Public Class NTSGridView
     Public Function NTSNuovo(ByVal strPar As String) As Boolean
         If Not Enabled OrElse Not NTSAllowInsert OrElse Sorgente Is Nothing Then Return False
         CloseEditor()
-        ' The new row joins the table at once, with the columns' defaults.
-        Dim v As DataRowView = TryCast(Sorgente.AddNew(), DataRowView)
-        If v IsNot Nothing Then v.EndEdit()
-        Sorgente.EndEdit()
-        Sorgente.MoveLast()
+        If Grid.AggiungiRiga() < 0 Then Return False
         Grid.Focus()
         Return True
     End Function
