@@ -156,3 +156,53 @@ Partial Public Class Ambiente
         Return f
     End Function
 End Class
+
+Partial Public Class Ambiente
+    ''' <summary>A real click of the mouse (xdotool) at a point of a control, its centre when none is given.</summary>
+    Public Shared Sub Clic(ByVal c As Control, Optional ByVal p As Drawing.Point? = Nothing)
+        Dim s As Drawing.Point = c.PointToScreen(If(p, New Drawing.Point(c.Width \ 2, c.Height \ 2)))
+        Xdotool("mousemove " & s.X & " " & s.Y & " sleep 0.2 click 1")
+    End Sub
+
+    ''' <summary>A real click on a cell of a grid (column by name, row by index).</summary>
+    Public Shared Sub Clic(ByVal g As DataGridView, ByVal nRiga As Integer, ByVal strColonna As String)
+        Dim r As Drawing.Rectangle = g.GetCellDisplayRectangle(g.Columns(strColonna).Index, nRiga, False)
+        Clic(g, New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))
+    End Sub
+
+    ''' <summary>A real click on the toolbar item of the form named strNome.</summary>
+    Public Shared Sub ClicBarra(ByVal f As Form, ByVal strNome As String)
+        Dim ts As ToolStrip = Tutti(f).OfType(Of ToolStrip).First(Function(t) t.Items.ContainsKey(strNome))
+        Dim r As Drawing.Rectangle = ts.Items(strNome).Bounds
+        Clic(ts, New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))
+    End Sub
+
+    ''' <summary>Real keys (xdotool key names, e.g. "Return", "shift+F4") or text typed.</summary>
+    Public Shared Sub Tasti(ByVal strTasti As String)
+        Xdotool("key " & strTasti)
+    End Sub
+    Public Shared Sub Scrivi(ByVal strTesto As String)
+        Xdotool("type """ & strTesto & """")
+    End Sub
+
+    Private Shared Function Tutti(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Tutti(x)))
+    End Function
+
+    ''' <summary>Runs xdotool on the display, then lets the program handle the events it caused.</summary>
+    Private Shared Sub Xdotool(ByVal strArgs As String)
+        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", strArgs) With {.UseShellExecute = False})
+            p.WaitForExit()
+        End Using
+        ' A real message loop for a while: DoEvents would leave out the dialog keys (Enter, Tab).
+        Dim ctx As New ApplicationContext
+        Using t As New Global.System.Windows.Forms.Timer With {.Interval = 400}
+            AddHandler t.Tick, Sub()
+                                   t.Stop()
+                                   ctx.ExitThread()
+                               End Sub
+            t.Start()
+            Application.Run(ctx)
+        End Using
+    End Sub
+End Class

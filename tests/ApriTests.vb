@@ -73,6 +73,7 @@ Public Class ApriTests
                                                                                                 z.eddescr_ValidatedAndChanged(z.edDescr, EventArgs.Empty)
                                                                                         End Select
                                                                                         nElenco = z.dcZoom.Count
+                                                                                        Assert.True(TestoVisibile(z.grZoom.Grid, 0, "ctt_descr"), "Descrizione not shown")
                                                                                         nScelto = CInt(z.grvZoom.NTSGetCurrentDataRow()("ctt_progr"))
                                                                                         If strModo = "conferma" Then z.cmdConferma.PerformClick() Else z.grvZoom_DoubleClick(z.grvZoom, EventArgs.Empty)
                                                                                     End Sub)
@@ -85,6 +86,60 @@ Public Class ApriTests
             Assert.True(If(strModo = "descr", nElenco = 1, nElenco >= 1))
             If strModo = "descr" Then Assert.Equal(nProgr, nScelto)
             Assert.Equal(nScelto, CInt(f.dsGest.Tables("CTTESTATE").Rows(0)("ctt_progr")))
+        End Using
+    End Sub
+
+    ''' <summary>The cell shows some text: dark pixels where the grid draws it.</summary>
+    Private Shared Function TestoVisibile(ByVal g As DataGridView, ByVal nRiga As Integer, ByVal strColonna As String) As Boolean
+        Dim r As Drawing.Rectangle = g.GetCellDisplayRectangle(g.Columns(strColonna).Index, nRiga, False)
+        Using bmp As New Drawing.Bitmap(g.Width, g.Height)
+            g.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, g.Width, g.Height))
+            For x As Integer = r.Left + 2 To r.Right - 3
+                For y As Integer = r.Top + 1 To r.Bottom - 2
+                    If bmp.GetPixel(x, y).GetBrightness < 0.4 Then Return True
+                Next
+            Next
+        End Using
+        Return False
+    End Function
+
+    ''' <summary>Typed in Descrizione and saved from the toolbar while the cursor is still in the field.</summary>
+    <Fact>
+    Public Sub HeaderEditInTheFocusedFieldIsSavedFromTheToolbar()
+        Using f As FRMCTGEST = amb.Finestra()
+            Apri(f, nProgr)
+            Ambiente.Clic(f.edCtt_descr)
+            Ambiente.Tasti("End")
+            Ambiente.Scrivi(" X")
+            Ambiente.ClicBarra(f, "tlbSalva")
+            Assert.Contains("Salvare le modifiche apportate alla comunicazione?", amb.Messaggi)
+            Assert.Equal(strDescr & " X", amb.Valore("SELECT ctt_descr FROM cttestate WHERE ctt_annoimp = 2024 AND ctt_progr = " & nProgr))
+        End Using
+    End Sub
+
+    ''' <summary>Enter on the last row and clicks on the new-row line add no row; a value typed there does.</summary>
+    <Fact>
+    Public Sub NewRowLineAddsARowOnlyWhenAValueIsTyped()
+        Using f As FRMCTGEST = amb.Finestra()
+            Apri(f, nProgr)
+            Dim g As DataGridView = f.grRighe.Grid
+            Ambiente.Clic(g, 2, "ctr_totoperatt")
+            Ambiente.Scrivi("7")
+            Ambiente.Tasti("Return")
+            Ambiente.Clic(g, 3, "ctr_mese")
+            Assert.Equal(3, Righe(f).Rows.Count)
+            Assert.Equal(3, f.dcRighe.Count)
+            ' The data stays on the last row: Ripristina restores it.
+            amb.Messaggi.Clear()
+            f.tlbRipristina.PerformClick()
+            Assert.Equal({"Ripristinare i valori originali della riga?"}, amb.Messaggi)
+            Assert.Equal(17000D, CDec(Righe(f).Rows(2)("ctr_totoperatt")))
+
+            Ambiente.Clic(g, 0, "ctr_mese")
+            Ambiente.Clic(g, 3, "ctr_mese")
+            Ambiente.Scrivi("4")
+            Ambiente.Tasti("Return")
+            Assert.Equal({1, 2, 3, 4}, Righe(f).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ctr_mese"))).ToArray)
         End Using
     End Sub
 
@@ -145,15 +200,16 @@ Public Class ApriTests
     Public Sub RowCommandsAndDeleteOfTheCommunication()
         Using f As FRMCTGEST = amb.Finestra()
             Apri(f, nProgr)
-            f.grRighe.Grid.Focus()
-            f.tlbRecordNuovo.PerformClick()
+            ' A click on the grid, then one on the toolbar, or a shortcut, as a user does.
+            Ambiente.Clic(f.grRighe.Grid, 1, "ctr_mese")
+            Ambiente.ClicBarra(f, "tlbRecordNuovo")
             Assert.Equal(4, f.dcRighe.Count)
             Assert.Equal(nProgr, CInt(Righe(f).Rows(3)("ctr_progr")))
-            f.tlbRecordRipristina.PerformClick()
+            Ambiente.ClicBarra(f, "tlbRecordRipristina")
             Assert.Equal(3, f.dcRighe.Count)
 
-            f.grRighe.Grid.CurrentCell = f.grRighe.Grid.Rows(1).Cells("ctr_mese")
-            f.tlbRecordCancella.PerformClick()
+            Ambiente.Clic(f.grRighe.Grid, 1, "ctr_mese")
+            Ambiente.Tasti("shift+F4")
             Assert.Equal(2, Righe(f).Rows.Count)
             Assert.Equal({1, 2}, Righe(f).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ctr_modulo"))).ToArray)
             Assert.Equal({1, 3}, Righe(f).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ctr_mese"))).ToArray)

@@ -89,7 +89,7 @@ Public Class LiveUpdateTests
     ''' <summary>Sets the opener of NTSProcessStart to a script that writes what it opens into the file returned.</summary>
     Friend Shared Function Apertura(ByVal amb As Ambiente) As String
         Dim strScript As String = Path.Combine(amb.Cartella, "apri")
-        File.WriteAllText(strScript, "#!/bin/sh" & vbLf & "echo ""$1"" > ""$0.txt""" & vbLf)
+        File.WriteAllText(strScript, "#!/bin/sh" & vbLf & "echo ""$1"" >> ""$0.txt""" & vbLf)
         Process.Start("chmod", "+x """ & strScript & """").WaitForExit()
         amb.oApp.Settings("Opener") = strScript
         Return strScript & ".txt"
@@ -105,16 +105,22 @@ Public Class LiveUpdateTests
     End Function
 End Class
 
-''' <summary>Job 11: Guida sends F1 to the main window, which opens the program's help (setting HelpFile).</summary>
+''' <summary>Job 11: Guida (toolbar) and F1 open the program's help, HelpFile relative to the settings file, once each.</summary>
 Public Class GuidaTests
     <Fact>
-    Public Sub GuidaOpensHelpFile()
+    Public Sub GuidaAndF1OpenTheHelpFileOnceEach()
         Dim amb As New Ambiente
+        Dim strIni As String = Path.Combine(amb.Cartella, "sytavan.ini")
+        File.AppendAllText(strIni, "HelpFile=guida.html" & vbLf)
+        amb.oApp.LeggiImpostazioni(strIni)
         Dim strAperto As String = LiveUpdateTests.Apertura(amb)
-        amb.oApp.Settings("HelpFile") = Path.Combine(amb.Cartella, "guida.html")
+        Dim strGuida As String = Path.Combine(amb.Cartella, "guida.html")
         Using f As FRMCTGEST = LiveUpdateTests.Apri(amb, 9)
-            f.tlbGuida.PerformClick()
-            Assert.Equal(Path.Combine(amb.Cartella, "guida.html"), LiveUpdateTests.Aperto(strAperto))
+            Ambiente.ClicBarra(f, "tlbGuida")
+            Assert.Equal(strGuida, LiveUpdateTests.Aperto(strAperto))
+            Ambiente.Tasti("F1")
+            Threading.Thread.Sleep(500)
+            Assert.Equal({strGuida, strGuida}, File.ReadAllLines(strAperto))
         End Using
     End Sub
 End Class

@@ -111,6 +111,8 @@ Public Class XmlTests
             fr.Init(amb.oMenu, Nothing)
             fr.InitEntity(ent)
             fr.Show()
+            ' The controls shown are the ones the form's fields and handlers hold, built once.
+            Assert.Same(fr.cmdConferma, Assert.Single(fr.Controls.Find("cmdConferma", True)))
             fr.ckInvia.Checked = True
             fr.ckComprimi.Checked = True
             fr.edIndir2.Text = "secondo@example.it"

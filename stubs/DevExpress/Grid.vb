@@ -54,20 +54,9 @@ Namespace Global.DevExpress.XtraGrid
             End Set
         End Property
 
-        ''' <summary>
-        ''' The grid has the focus, or is the control its form gives the focus to: after a dialog or
-        ''' message box closes, Mono can leave the focus on no window while the grid is still the
-        ''' form's active control.
-        ''' </summary>
         Public Shadows ReadOnly Property Focused As Boolean
             Get
-                If ContainsFocus Then Return True
-                Dim c As ContainerControl = FindForm()
-                While c IsNot Nothing
-                    If c.ActiveControl Is Me Then Return True
-                    c = TryCast(c.ActiveControl, ContainerControl)
-                End While
-                Return False
+                Return ContainsFocus
             End Get
         End Property
 
@@ -420,7 +409,7 @@ Namespace Global.DevExpress.XtraGrid.Views.Grid
 
         Public ReadOnly Property Focused As Boolean
             Get
-                Return GridControl IsNot Nothing AndAlso GridControl.Focused
+                Return GridControl IsNot Nothing AndAlso GridControl.ContainsFocus
             End Get
         End Property
 

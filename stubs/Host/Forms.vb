@@ -37,10 +37,19 @@ Public Class FRM__CHIL
         RiattivaUltima(Me)
     End Sub
 
-    ''' <summary>The window left on top, but escluso, is the active one again: a closed dialog or message box hands it the keys and the focus back.</summary>
+    ''' <summary>
+    ''' The window left on top, but escluso, is the active one again, and its control gets the keys:
+    ''' Mono leaves them to no window once a dialog or message box has closed.
+    ''' </summary>
     Friend Shared Sub RiattivaUltima(Optional ByVal escluso As Form = Nothing)
         Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x IsNot escluso AndAlso x.Visible)
-        If f IsNot Nothing Then NominaAttiva(f)
+        If f Is Nothing Then Exit Sub
+        NominaAttiva(f)
+        Dim c As Control = f
+        While TypeOf c Is ContainerControl AndAlso CType(c, ContainerControl).ActiveControl IsNot Nothing
+            c = CType(c, ContainerControl).ActiveControl
+        End While
+        If c IsNot f AndAlso Not c.Focused Then c.Focus()
     End Sub
 
     ''' <summary>
