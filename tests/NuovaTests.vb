@@ -39,26 +39,27 @@ Public Class NuovoRifiutatoTests
     Public Sub RefusedNuovoLeavesNothingToSave()
         Dim amb As New Ambiente
         Dim nTestate As Long = CLng(amb.Valore("SELECT COUNT(*) FROM cttestate"))
-        Dim f As FRMCTGEST = amb.Finestra()
-        Ambiente.AlDialogo(Of FRMCTNUOV)(Sub(d)
-                                              d.edAnno.Focus()
-                                              d.edAnno.Text = "2024"
-                                              d.edDescr.Focus()
-                                              d.edDescr.Text = "Secondo trimestre"
-                                              d.cbPeriodicita.SelectedValue = "T"
-                                              d.ck2Trim.Checked = True
-                                              d.edCodFisDich.Text = "RSSMRA80A01H501U"
-                                              d.cbCodCarica.SelectedValue = "1"
-                                              d.ckImpTrasmissione.Checked = False
-                                              d.ckFirmaDich.Checked = True
-                                              d.cmdConferma.PerformClick()
-                                              If d.Visible Then d.cmdAnnulla.PerformClick()
-                                          End Sub)
-        f.tlbNuovo.PerformClick()
-        Assert.Contains("Non esistono dati da elaborare, impossibile proseguire.", amb.Messaggi)
-        f.tlbEsci.PerformClick()
-        Assert.False(f.Visible)
-        Assert.DoesNotContain("Salvare le modifiche apportate alla comunicazione?", amb.Messaggi)
+        Using f As FRMCTGEST = amb.Finestra()
+            Ambiente.AlDialogo(Of FRMCTNUOV)(Sub(d)
+                                                  d.edAnno.Focus()
+                                                  d.edAnno.Text = "2024"
+                                                  d.edDescr.Focus()
+                                                  d.edDescr.Text = "Secondo trimestre"
+                                                  d.cbPeriodicita.SelectedValue = "T"
+                                                  d.ck2Trim.Checked = True
+                                                  d.edCodFisDich.Text = "RSSMRA80A01H501U"
+                                                  d.cbCodCarica.SelectedValue = "1"
+                                                  d.ckImpTrasmissione.Checked = False
+                                                  d.ckFirmaDich.Checked = True
+                                                  d.cmdConferma.PerformClick()
+                                                  If d.Visible Then d.cmdAnnulla.PerformClick()
+                                              End Sub)
+            f.tlbNuovo.PerformClick()
+            Assert.Contains("Non esistono dati da elaborare, impossibile proseguire.", amb.Messaggi)
+            f.tlbEsci.PerformClick()
+            Assert.False(f.Visible)
+            Assert.DoesNotContain("Salvare le modifiche apportate alla comunicazione?", amb.Messaggi)
+        End Using
         Assert.Equal(nTestate, CLng(amb.Valore("SELECT COUNT(*) FROM cttestate")))
     End Sub
 End Class
