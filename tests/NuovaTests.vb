@@ -4,21 +4,7 @@ Public Class NuovaTests
     Public Sub NuovoFromTheMainWindowFillsGridsAndSalvaStoresThem()
         Dim amb As New Ambiente
         Using f As FRMCTGEST = amb.Finestra()
-            Ambiente.AlDialogo(Of FRMCTNUOV)(Sub(d)
-                                                  ' Typed and left, as a user does: the next free progressive of the year follows.
-                                                  d.edAnno.Focus()
-                                                  d.edAnno.Text = "2024"
-                                                  d.edDescr.Focus()
-                                                  d.cbPeriodicita.SelectedValue = "M"
-                                                  d.ck1Trim.Checked = True
-                                                  d.edDescr.Text = "Primo trimestre"
-                                                  d.edCodFisDich.Text = "RSSMRA80A01H501U"
-                                                  d.cbCodCarica.SelectedValue = "1"
-                                                  d.ckImpTrasmissione.Checked = False
-                                                  d.ckFirmaDich.Checked = True
-                                                  d.cmdConferma.PerformClick()
-                                                  If d.Visible Then d.cmdAnnulla.PerformClick()
-                                              End Sub)
+            AlNuovo("M", "Primo trimestre", Function(d) d.ck1Trim)
             f.tlbNuovo.PerformClick()
             Assert.True(f.tlbSalva.Enabled, String.Join(vbLf, amb.Messaggi))
             Assert.Equal(3, f.grRighe.Grid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
@@ -31,6 +17,25 @@ Public Class NuovaTests
             Assert.Equal("Primo trimestre", amb.Valore("SELECT ctt_descr FROM cttestate WHERE ctt_annoimp = 2024 AND ctt_progr = " & nProgr))
         End Using
     End Sub
+
+    ''' <summary>The user's part in FRMCTNUOV: year 2024, periodicity, the quarter's box, the declarant, Conferma.</summary>
+    Friend Shared Sub AlNuovo(ByVal strPeriodicita As String, ByVal strDescr As String, ByVal trimestre As Func(Of FRMCTNUOV, CheckBox))
+        Ambiente.AlDialogo(Of FRMCTNUOV)(Sub(d)
+                                              ' Typed and left, as a user does: the next free progressive of the year follows.
+                                              d.edAnno.Focus()
+                                              d.edAnno.Text = "2024"
+                                              d.edDescr.Focus()
+                                              d.cbPeriodicita.SelectedValue = strPeriodicita
+                                              trimestre(d).Checked = True
+                                              d.edDescr.Text = strDescr
+                                              d.edCodFisDich.Text = "RSSMRA80A01H501U"
+                                              d.cbCodCarica.SelectedValue = "1"
+                                              d.ckImpTrasmissione.Checked = False
+                                              d.ckFirmaDich.Checked = True
+                                              d.cmdConferma.PerformClick()
+                                              If d.Visible Then d.cmdAnnulla.PerformClick()
+                                          End Sub)
+    End Sub
 End Class
 
 Public Class NuovoRifiutatoTests
@@ -40,20 +45,7 @@ Public Class NuovoRifiutatoTests
         Dim amb As New Ambiente
         Dim nTestate As Long = CLng(amb.Valore("SELECT COUNT(*) FROM cttestate"))
         Using f As FRMCTGEST = amb.Finestra()
-            Ambiente.AlDialogo(Of FRMCTNUOV)(Sub(d)
-                                                  d.edAnno.Focus()
-                                                  d.edAnno.Text = "2024"
-                                                  d.edDescr.Focus()
-                                                  d.edDescr.Text = "Secondo trimestre"
-                                                  d.cbPeriodicita.SelectedValue = "T"
-                                                  d.ck2Trim.Checked = True
-                                                  d.edCodFisDich.Text = "RSSMRA80A01H501U"
-                                                  d.cbCodCarica.SelectedValue = "1"
-                                                  d.ckImpTrasmissione.Checked = False
-                                                  d.ckFirmaDich.Checked = True
-                                                  d.cmdConferma.PerformClick()
-                                                  If d.Visible Then d.cmdAnnulla.PerformClick()
-                                              End Sub)
+            NuovaTests.AlNuovo("T", "Secondo trimestre", Function(d) d.ck2Trim)
             f.tlbNuovo.PerformClick()
             Assert.Contains("Non esistono dati da elaborare, impossibile proseguire.", amb.Messaggi)
             f.tlbEsci.PerformClick()
