@@ -35,11 +35,19 @@ Partial Public Class FRMCTGEST
 
         Dim fr As FRMCTNUOV = Nothing
         Dim strMsg As String = ""
+        ' The communication on screen: a refused Nuovo gives it back to the entity.
+        Dim dsAperto As DataSet = dsGest
+        Dim nProgrAperto As Integer, nAnnoAperto As Integer
+        Dim bTestataModificata As Boolean, bRigheModificate As Boolean
 
         Try
             ' Pending changes are saved, or the user is asked about them, before the dialog opens.
             ' A failed or refused save leaves the current communication on screen.
             If Not Salva(True, False) Then Exit Sub
+            nProgrAperto = oCleGest.nProgr
+            nAnnoAperto = oCleGest.nAnno
+            bTestataModificata = oCleGest.bTestataHasChanges
+            bRigheModificate = oCleGest.bRigheHasChanges
 
             fr = CType(NTSNewFormModal("FRMCTNUOV"), FRMCTNUOV)
             fr.Init(oMenu, Nothing, DittaCorrente, Nothing)
@@ -52,9 +60,18 @@ Partial Public Class FRMCTGEST
 
             Me.Cursor = Cursors.WaitCursor
 
-            ' Elabora fills dsGest. The grids are rebound only after it succeeds, so on failure
-            ' they keep showing the previous data.
-            If Not oCleGest.Elabora(dsGest) Then Exit Sub
+            ' Elabora fills dsGest with a new DataSet. The grids are rebound only after it succeeds;
+            ' on failure the form and the entity go back to the communication on screen, if any.
+            If Not oCleGest.Elabora(dsGest) Then
+                dsGest = dsAperto
+                oCleGest.dsShared = dsAperto
+                oCleGest.nProgr = nProgrAperto
+                oCleGest.nAnno = nAnnoAperto
+                oCleGest.bTestataHasChanges = bTestataModificata
+                oCleGest.bRigheHasChanges = bRigheModificate
+                If nStatoCorrente = enumStato.DOPO_APRI Then Call MostraComunicazione()
+                Exit Sub
+            End If
 
             If oCleGest.nCountLog > 0 Then
                 If oApp.MsgBoxInfoYesNo_DefYes(oApp.Tr(Me, 131405169643064473, "Esistono dei messaggi nel file di log." & vbCrLf & "Vuoi visualizzarlo?")) = Windows.Forms.DialogResult.Yes Then
@@ -92,7 +109,6 @@ Partial Public Class FRMCTGEST
     Public Overridable Sub tlbApri_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbApri.ItemClick
 
         Dim fr As FRMCTAPRI = Nothing
-        Dim strTmpParam As String
 
         Try
             If Not Salva(True, False) Then Exit Sub
@@ -112,6 +128,32 @@ Partial Public Class FRMCTGEST
                 oApp.MsgBoxErr(oApp.Tr(Me, 131351866794783383, "Non sono stati trovati dati con queste caratteristiche."))
                 Exit Sub
             End If
+            Call MostraComunicazione()
+
+        Catch ex As Exception
+            GestErr(ex, Me, "")
+        Finally
+
+            Me.Cursor = Cursors.Default
+
+            If fr IsNot Nothing Then
+                fr.Dispose()
+                fr = Nothing
+            End If
+
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Shows the communication that the entity holds in dsGest: its period and parameters for the
+    ''' entity, the grids, the bound fields and the window's state.
+    ''' </summary>
+    Public Overridable Sub MostraComunicazione()
+
+        Dim strTmpParam As String
+
+        Try
             Call oCleGest.IvaDiGruppo(oCleGest.nAnno)
 
 
@@ -214,11 +256,6 @@ Partial Public Class FRMCTGEST
         Finally
 
             Me.Cursor = Cursors.Default
-
-            If fr IsNot Nothing Then
-                fr.Dispose()
-                fr = Nothing
-            End If
 
         End Try
 

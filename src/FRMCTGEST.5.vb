@@ -20,8 +20,12 @@ Partial Public Class FRMCTGEST
         Dim bAperto As Boolean = (nStato = enumStato.DOPO_APRI)
 
         If Not bAperto Then
-            ' The window is emptied: the grids and the bound header fields show nothing.
+            ' The window is emptied: the grids and the bound header fields show nothing. Mono
+            ' leaves a bound field as it was when its list empties, so the fields are cleared here.
             dsGest.Clear()
+            edCtt_descr.Text = ""
+            edCtt_nomefile.Text = ""
+            ckCtt_prodef.Checked = False
         End If
 
         tlbSalva.Enabled = bAperto

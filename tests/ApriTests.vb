@@ -11,7 +11,7 @@ Public Class ApriTests
     End Sub
 
     ''' <summary>Apri from the toolbar, the key typed in FRMCTAPRI.</summary>
-    Private Sub Apri(ByVal f As FRMCTGEST, ByVal nNum As Integer)
+    Friend Shared Sub Apri(ByVal f As FRMCTGEST, ByVal nNum As Integer)
         Ambiente.AlDialogo(Of FRMCTAPRI)(Sub(d)
                                               d.edProgr.Text = nNum.ToString
                                               d.edAnno.Text = "2024"
@@ -143,6 +143,26 @@ Public Class ApriTests
         End Using
     End Sub
 
+    ''' <summary>Ripristina after a header edit and a new row: the field shows the restored description, and Salva keeps it.</summary>
+    <Fact>
+    Public Sub RipristinaShowsTheRestoredHeaderField()
+        Using f As FRMCTGEST = amb.Finestra()
+            Apri(f, nProgr)
+            Ambiente.Clic(f.edCtt_descr)
+            Ambiente.Tasti("End")
+            Ambiente.Scrivi(" Y")
+            Ambiente.Clic(f.grRighe.Grid, 3, "ctr_totoperatt")
+            Ambiente.Scrivi("99")
+            Ambiente.Tasti("Tab")
+            Ambiente.ClicBarra(f, "tlbRipristina")
+            Assert.Equal(3, Righe(f).Rows.Count)
+            Assert.Equal(strDescr, f.edCtt_descr.Text)
+            Ambiente.Clic(f.edCtt_descr)
+            Ambiente.ClicBarra(f, "tlbSalva")
+            Assert.Equal(strDescr, amb.Valore("SELECT ctt_descr FROM cttestate WHERE ctt_annoimp = 2024 AND ctt_progr = " & nProgr))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub EditingARowRecalculatesAndSaveKeepsIt()
         Using f As FRMCTGEST = amb.Finestra()
@@ -219,7 +239,8 @@ Public Class ApriTests
             f.tlbVisParam.PerformClick()
             Assert.Contains(amb.Messaggi, Function(m) m.StartsWith("PARAMETRI ESTRAZIONE DATI"))
 
-            f.tlbCancella.PerformClick()
+            Ambiente.ClicBarra(f, "tlbCancella")
+            Assert.Equal("", f.edCtt_descr.Text)
             Assert.Equal(0L, CLng(amb.Valore("SELECT COUNT(*) FROM cttestate WHERE ctt_annoimp = 2024 AND ctt_progr = " & nProgr)))
             Assert.Equal(0L, CLng(amb.Valore("SELECT COUNT(*) FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_progr = " & nProgr)))
             Assert.False(f.tlbSalva.Enabled)

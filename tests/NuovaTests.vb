@@ -54,6 +54,34 @@ Public Class NuovoRifiutatoTests
         End Using
         Assert.Equal(nTestate, CLng(amb.Valore("SELECT COUNT(*) FROM cttestate")))
     End Sub
+
+    ''' <summary>A Nuovo refused while a communication is open gives it back: Genera PDF asks nothing, Salva stores the edit to it and nothing else.</summary>
+    <Fact>
+    Public Sub RefusedNuovoKeepsWorkingOnTheOpenCommunication()
+        Dim amb As New Ambiente
+        Dim ds As New DataSet
+        Assert.True(amb.NuovaComunicazione(amb.Entita(), ds, 2024, "M", 1, True, "Aperta"))
+        Dim nProgr As Integer = CInt(ds.Tables("CTTESTATE").Rows(0)("ctt_progr"))
+        Dim nTestate As Long = CLng(amb.Valore("SELECT COUNT(*) FROM cttestate"))
+        Using f As FRMCTGEST = amb.Finestra()
+            ApriTests.Apri(f, nProgr)
+            NuovaTests.AlNuovo("T", "Secondo trimestre", Function(d) d.ck2Trim)
+            Ambiente.ClicBarra(f, "tlbNuovo")
+            Assert.Contains("Non esistono dati da elaborare, impossibile proseguire.", amb.Messaggi)
+            Assert.Equal("31/03/2024", f.oCleGest.strFinePeriodo)
+            ' No to opening the PDF's folder.
+            amb.Risposte.Enqueue(MsgBoxResult.No)
+            Ambiente.ClicBarra(f, "tlbGeneraPdf")
+            Assert.DoesNotContain("Salvare le modifiche apportate alla comunicazione?", amb.Messaggi)
+            Assert.Contains("File " & f.oCleGest.strNomeFile & vbCrLf & "generato correttamente.", amb.Messaggi)
+            Ambiente.Clic(f.edCtt_descr)
+            Ambiente.Tasti("End")
+            Ambiente.Scrivi(" X")
+            Ambiente.ClicBarra(f, "tlbSalva")
+        End Using
+        Assert.Equal("Aperta X", amb.Valore("SELECT ctt_descr FROM cttestate WHERE ctt_annoimp = 2024 AND ctt_progr = " & nProgr))
+        Assert.Equal(nTestate, CLng(amb.Valore("SELECT COUNT(*) FROM cttestate")))
+    End Sub
 End Class
 
 ''' <summary>The rules the new communication rests on: periodicity and quarter, merge, refusals.</summary>

@@ -122,12 +122,13 @@ Public Class FRM__CHIL
         End Select
     End Sub
 
-    Private Sub AggiornaCampi(ByVal ctl As Control)
+    ''' <summary>The bound fields read their values again; the focused one too when bAncheAttivo.</summary>
+    Friend Sub AggiornaCampi(ByVal ctl As Control, Optional ByVal bAncheAttivo As Boolean = False)
         For Each b As Binding In ctl.DataBindings
-            If Not ctl.Focused Then b.ReadValue()
+            If bAncheAttivo OrElse Not ctl.Focused Then b.ReadValue()
         Next
         For Each c As Control In ctl.Controls
-            AggiornaCampi(c)
+            AggiornaCampi(c, bAncheAttivo)
         Next
     End Sub
 
@@ -574,9 +575,15 @@ Public Class NTSGridView
         Return True
     End Function
 
-    ''' <summary>Shows the restored values.</summary>
+    ''' <summary>
+    ''' Shows the restored values, in the grid and in the window's fields: Mono's binding manager
+    ''' stops telling the bound fields of a row changed in place once an edit on it has ended.
+    ''' </summary>
     Public Sub NTSRipristinaRigaCorrenteAfter()
-        If GridControl IsNot Nothing Then GridControl.Grid.Refresh()
+        If GridControl Is Nothing Then Exit Sub
+        GridControl.Grid.Refresh()
+        Dim f As FRM__CHIL = TryCast(GridControl.FindForm(), FRM__CHIL)
+        If f IsNot Nothing Then f.AggiornaCampi(f, True)
     End Sub
 End Class
 
