@@ -69,8 +69,8 @@ Partial Public Class FRMCTGEST
         dcTestate.EndEdit()
         dcRighe.EndEdit()
 
-        ' An empty window has nothing to save, even when a refused Nuovo left a header in dsGest.
-        If oCleGest Is Nothing OrElse nStatoCorrente = enumStato.VUOTO OrElse Not dsGest.Tables.Contains("CTTESTATE") Then Return True
+        ' An empty window has nothing to save.
+        If oCleGest Is Nothing OrElse nStatoCorrente = enumStato.VUOTO Then Return True
         ' Values changed through the entity, or rows added or deleted: a bound field that writes
         ' back the same value is no change.
         If Not (oCleGest.bTestataHasChanges OrElse oCleGest.bRigheHasChanges _
