@@ -837,7 +837,7 @@ Public Class CLDCTGEST
             ' The argument order is fixed. When the custom function takes over, dVp2, dVp3 and ds
             ' are read back from positions 5, 6 and 10, and its result is returned in place of the
             ' queries below.
-            Dim args As New ArrayList({strDitta, nAnnoIva, strDatini, strDatfin, strMentri, dVp2, dVp3, bIncludiArt15, bDaControlloAutofatture, bDaControlloArt15, ds, bVp2DtComiva, bVp3DtComiva})
+            Dim args As New ArrayList({strDitta, nAnnoIva, strDatini, strDatfin, strMentri, dVp2, dVp3, bIncludiArt15, bDaControlloAutofatture, bDaControlloArt15, ds, bDaControlloContiEsclusi, bVp2DtComiva, bVp3DtComiva})
             If CheckInvokeCustomFunction(CustomClass, Me, Reflection.MethodBase.GetCurrentMethod, args, oRetVal) = True Then
                 dVp2 = NTSCDec(args(5))
                 dVp3 = NTSCDec(args(6))
@@ -1347,7 +1347,7 @@ Public Class CLDCTGEST
             Dim oRetVal As Object = Nothing
             ' Positions 5, 6 and 10 are dVp2, dVp3 and ds, and they are read back when the custom
             ' function handles the call.
-            Dim args As New ArrayList({strDitta, nAnnoIva, strDatini, strDatfin, strMentri, dVp2, dVp3, bIncludiArt15, bDaControlloAutofatture, bDaControlloArt15, ds})
+            Dim args As New ArrayList({strDitta, nAnnoIva, strDatini, strDatfin, strMentri, dVp2, dVp3, bIncludiArt15, bDaControlloAutofatture, bDaControlloArt15, ds, bDaControlloContiEsclusi})
             If CheckInvokeCustomFunction(CustomClass, Me, Reflection.MethodBase.GetCurrentMethod, args, oRetVal) = True Then
                 dVp2 = NTSCDec(args(5))
                 dVp3 = NTSCDec(args(6))

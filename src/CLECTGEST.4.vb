@@ -137,7 +137,7 @@ Partial Public Class CLECTGEST
 		End Try
 	End Sub
 	'------------------------------------------------------------------------------------------------------------------------
-	Public Overridable Sub BeforeColUpdate_RIGHE_ctr_interdovu(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs)
+	Public Overridable Sub BeforeColUpdate_RIGHE_ctr_interdov(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs)
 		Try
 			If ((CLN__STD.NTSCDec(e.ProposedValue) <> 0) _
 				AndAlso (CLN__STD.NTSCStr(dsShared.Tables("CTTESTATE").Rows(0)("ctt_liqgruppo")) = "S")) Then

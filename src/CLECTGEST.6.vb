@@ -137,7 +137,7 @@ Partial Public Class CLECTGEST
             If nAnno >= 2018 Then
                If NTSCStr(oRigaRif.Item("ctr_opstraor")) <> "N" And NTSCStr(dsShared.Tables("CTTESTATE").Rows(0).Item("ctt_liqgruppo")) = "S" Then
                   Call MyBase.ThrowRemoteEvent(New NTSEventArgs("", oApp.Tr(Me, 131356897213370519, "Non è possibile indicare le operazioni straordinarie se la liquidazione è di tipo IVA di gruppo.")))
-                  oRigaRif.Item("ctr_opstraord") = "N"
+                  oRigaRif.Item("ctr_opstraor") = "N"
                   Return False
 
                End If
@@ -331,7 +331,7 @@ Partial Public Class CLECTGEST
             End If
 
             ' *** E' possibile indicare gli interessi dovuti solamente se è indicato il trimestre e se esso non assume i valori 4 o 5.
-            If NTSCDec(oRigaRif.Item("ctr_interdov")) <> 0 And (NTSCInt(oRigaRif.Item("ctr_trimestre")) < 0 _
+            If NTSCDec(oRigaRif.Item("ctr_interdov")) <> 0 And (NTSCInt(oRigaRif.Item("ctr_trimestre")) = 0 _
                       Or NTSCInt(oRigaRif.Item("ctr_trimestre")) = 4 _
                       Or NTSCInt(oRigaRif.Item("ctr_trimestre")) = 5) Then
 

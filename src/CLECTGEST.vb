@@ -252,6 +252,8 @@ Partial Public Class CLECTGEST
          nAnno = 0
 
          If Not Apri(ds) Then
+            nProgr = ncProgr
+            nAnno = ncAnno
             Return False
          End If
 

@@ -217,7 +217,7 @@ Partial Public Class FRMCTGEST
                 Dim nValpar As Integer = strTmpParam.IndexOf("VP2")
                 ' bVp2DtComiva is set when "competenza" appears anywhere at or after the first
                 ' "VP2" in the extraction parameters, not only inside the VP2 entry.
-                Dim nValp As Integer = strTmpParam.IndexOf("competenza", nValpar)
+                Dim nValp As Integer = If(nValpar = -1, -1, strTmpParam.IndexOf("competenza", nValpar))
 
 
                 If nValp <> -1 Then
@@ -227,7 +227,7 @@ Partial Public Class FRMCTGEST
                 nValpar = strTmpParam.IndexOf("VP3")
                 ' The same search for VP3. The start index is the first "VP3", so a "competenza"
                 ' written after it is enough to set the flag.
-                nValp = strTmpParam.IndexOf("competenza", nValpar)
+                nValp = If(nValpar = -1, -1, strTmpParam.IndexOf("competenza", nValpar))
 
                 If nValp <> -1 Then
                     oCleGest.bVp3DtComiva = True
@@ -646,6 +646,7 @@ Partial Public Class FRMCTGEST
             GestErr(ex, Me, "")
         Finally
             Me.Cursor = Cursors.Default
+            ofd.Dispose()
 
         End Try
 

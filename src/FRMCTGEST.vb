@@ -61,8 +61,8 @@ Partial Public Class FRMCTGEST
     ''' </summary>
     Const CREATE_DEFAULT_ERROR_MODE = &H4000000
 
-    Private Declare Function FormatMessage Lib "kernel32" Alias "FormatMessageA" (ByVal dwFlags As Long, ByVal lpSource As Long, ByVal dwMessageId As Long, ByVal dwLanguageId As Long, ByVal lpBuffer As String, ByVal nSize As Long, ByVal Args As Long) As Long
-    Private Declare Function GetLastError Lib "kernel32" () As Long
+    Private Declare Function FormatMessage Lib "kernel32" Alias "FormatMessageA" (ByVal dwFlags As Integer, ByVal lpSource As IntPtr, ByVal dwMessageId As Integer, ByVal dwLanguageId As Integer, ByVal lpBuffer As String, ByVal nSize As Integer, ByVal Args As IntPtr) As Integer
+    Private Declare Function GetLastError Lib "kernel32" () As Integer
     ''' <summary>
     ''' Makes FormatMessage take the message text for an error code from the system message table.
     ''' </summary>

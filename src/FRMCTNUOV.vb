@@ -376,9 +376,9 @@ Public Class FRMCTNUOV
                 ' It fails if the group start is on or after the quarter end, or the group end is
                 ' on or before the quarter start. Example, second quarter 2020
                 ' (01/04/2020–30/06/2020): a group start of 30/06/2020 is rejected, and so is a
-                ' group end of 01/04/2020.
-                If NTSCDate(dttAnaz.Rows(0)("ai_dtinivgr")) >= (NTSCDate(FinePeriodo)) _
-                    Or NTSCDate(dttAnaz.Rows(0)("ai_dtfiivgr")) <= (NTSCDate(InizioPeriodo)) Then
+                ' group end of 01/04/2020. A company with no group record for the year fails too.
+                If dttAnaz.Rows.Count = 0 OrElse NTSCDate(dttAnaz.Rows(0)("ai_dtinivgr")) >= (NTSCDate(FinePeriodo)) _
+                    OrElse NTSCDate(dttAnaz.Rows(0)("ai_dtfiivgr")) <= (NTSCDate(InizioPeriodo)) Then
                     oApp.MsgBoxErr(oApp.Tr(Me, 131363684774535004, "Impossibile elaborare l'IVA di gruppo: la ditta non faceva parte di un gruppo nel periodo selezionato."))
                     Return False
                 End If

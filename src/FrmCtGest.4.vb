@@ -91,7 +91,11 @@ Partial Public Class FRMCTGEST
                strErrWS = vbCrLf & exnoURL.Message & vbCrLf & "URL non disponibile " & strUrl
                Return False
             End Try
-            description = System.Web.Services.Description.ServiceDescription.Read(reader)
+            Try
+               description = System.Web.Services.Description.ServiceDescription.Read(reader)
+            Finally
+               reader.Close()
+            End Try
 
             ' Loop through the Services property to validate the name.
             Dim serviceFound As Boolean = False

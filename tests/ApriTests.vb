@@ -43,11 +43,21 @@ Public Class ApriTests
             Apri(f, 999)
             Assert.Contains("Elaborazione inesistente.", amb.Messaggi)
             Assert.False(f.tlbSalva.Enabled)
+            ' Parameters without the VP2 and VP3 lines, as a communication may hold.
+            amb.Esegui("UPDATE cttestate SET ctt_param = 'Estrazione' WHERE ctt_annoimp = 2024 AND ctt_progr = " & nProgr)
             Apri(f, nProgr)
             Assert.True(f.tlbSalva.Enabled, String.Join(vbLf, amb.Messaggi))
             Assert.Equal(3, Righe(f).Rows.Count)
             Assert.True(f.oCleGest.b1Trimestre)
             Assert.Equal("31/03/2024", f.oCleGest.strFinePeriodo)
+            ' The rows scrolled to their last columns, then opened again: the grid shows its first column.
+            Dim hsb As HScrollBar = f.grRighe.Grid.Controls.OfType(Of HScrollBar).First()
+            For i As Integer = 1 To 3
+                Ambiente.Clic(hsb, New Drawing.Point(hsb.Width - 30, hsb.Height \ 2))
+            Next
+            Assert.Equal(0, f.grRighe.Grid.GetCellDisplayRectangle(0, 0, False).Width)
+            Apri(f, nProgr)
+            Assert.NotEqual(0, f.grRighe.Grid.GetCellDisplayRectangle(0, 0, False).Width)
         End Using
     End Sub
 
@@ -186,6 +196,45 @@ Public Class ApriTests
             f.tlbSalva.PerformClick()
             Assert.Equal(5000D, CDec(amb.Valore("SELECT ctr_ivaesig FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_mese = 1 AND ctr_progr = " & nProgr)))
             Assert.Equal("S", amb.Valore("SELECT ctr_subforn FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_mese = 1 AND ctr_progr = " & nProgr))
+        End Using
+    End Sub
+
+    ''' <summary>Row rules: interest needs a quarter; a group settlement takes neither interest nor extraordinary operations.</summary>
+    <Fact>
+    Public Sub RowRulesOnInterestAndGroupSettlements()
+        Dim Scrivi = Sub(g As DataGridView, strColonna As String, oValore As Object)
+                         g.Focus()
+                         g.CurrentCell = g.Rows(0).Cells(strColonna)
+                         g.BeginEdit(True)
+                         If TypeOf oValore Is String Then
+                             g.EditingControl.Text = oValore
+                         Else
+                             CType(g.CurrentCell, IDataGridViewEditingCell).EditingCellFormattedValue = oValore
+                             g.NotifyCurrentCellDirty(True)
+                         End If
+                         g.EndEdit()
+                     End Sub
+        Using f As FRMCTGEST = amb.Finestra()
+            Apri(f, nProgr)
+            Scrivi(f.grRighe.Grid, "ctr_interdov", "10")
+            Ambiente.ClicBarra(f, "tlbSalva")
+            Assert.Contains("E' possibile indicare gli interessi dovuti solamente se è indicato il trimestre e se esso non assume i valori 4 o 5.", amb.Messaggi)
+            Assert.Equal(0D, CDec(amb.Valore("SELECT ctr_interdov FROM ctrighe WHERE ctr_annoimp = 2024 AND ctr_mese = 1 AND ctr_progr = " & nProgr)))
+        End Using
+
+        Dim ent As CLECTGEST = amb.Entita()
+        ent.bIvaDiGruppo = True
+        Dim ds As New DataSet
+        Assert.True(amb.NuovaComunicazione(ent, ds, 2024, "M", 4, True, "Gruppo"), String.Join(vbLf, amb.Messaggi))
+        Using f As FRMCTGEST = amb.Finestra()
+            Apri(f, CInt(ds.Tables("CTTESTATE").Rows(0)("ctt_progr")))
+            Scrivi(f.grRighe.Grid, "ctr_interdov", "10")
+            Assert.Contains("Per le liquidazioni di gruppo, non è possibile indicare gli interessi dovuti.", amb.Messaggi)
+            Assert.Equal(0D, CDec(Righe(f).Rows(0)("ctr_interdov")))
+            Scrivi(f.grRighe.Grid, "ctr_opstraor", True)
+            Ambiente.ClicBarra(f, "tlbSalva")
+            Assert.Contains("Non è possibile indicare le operazioni straordinarie se la liquidazione è di tipo IVA di gruppo.", amb.Messaggi)
+            Assert.Equal("N", Righe(f).Rows(0)("ctr_opstraor"))
         End Using
     End Sub
 

@@ -394,6 +394,14 @@ Namespace Global.DevExpress.XtraGrid.Views.Grid
         Public Overrides Sub BuildColumns()
             If GridControl Is Nothing Then Exit Sub
             Dim g As DataGridView = GridControl.Grid
+            ' Mono keeps the first scrolled column across Clear, and paints from it while the grid
+            ' has fewer columns: the grid is first scrolled back to its first column, through its
+            ' scroll bar, the only way Mono's grid scrolls its columns.
+            Dim hsb As HScrollBar = g.Controls.OfType(Of HScrollBar).FirstOrDefault()
+            If hsb IsNot Nothing AndAlso g.Columns.Count > 0 Then
+                hsb.Value = 0
+                GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(hsb, {New ScrollEventArgs(ScrollEventType.First, 0)})
+            End If
             g.Columns.Clear()
             For Each c In Columns.Where(Function(x) x.Visible AndAlso x.VisibleIndex >= 0).OrderBy(Function(x) x.VisibleIndex)
                 g.Columns.Add(c.CreateGridColumn())
