@@ -29,8 +29,8 @@ Partial Public Class CLECTGEST
 	'------------------------------------------------------------------------------------------------------------------------
 	Public Overridable Sub BeforeColUpdate_RIGHE(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs)
 		Dim strErrore As String = ""
-		Dim myChiarim As String
-		Dim m As System.Reflection.MethodInfo
+		Dim strMethodName As String
+		Dim oMetodo As System.Reflection.MethodInfo
 		Try
 			' An unchanged value leaves a marker "COLUMN;" in strPrevCelValue so that
 			' AfterColUpdate_RIGHE skips the same column. The two methods must keep this pairing,
@@ -44,14 +44,14 @@ Partial Public Class CLECTGEST
 			If Not CLN__STD.CheckCellaShort(e, strErrore) Then
 				Throw New NTSException(strErrore)
 			End If
-			myChiarim = "BeforeColUpdate_RIGHE_" & e.Column.ColumnName.ToLower
+			strMethodName = "BeforeColUpdate_RIGHE_" & e.Column.ColumnName.ToLower
 			' The column handler is found by name: "BeforeColUpdate_RIGHE_" plus the lower-case
 			' column name. GetMethod without binding flags sees public methods only. A handler
 			' that is renamed or made non-public is silently not called. Me.GetType means an
 			' override in a derived class is the one found.
-			m = Me.GetType.GetMethod(myChiarim)
-			If Not m Is Nothing Then
-				m.Invoke(Me, New Object() {sender, e})
+			oMetodo = Me.GetType.GetMethod(strMethodName)
+			If Not oMetodo Is Nothing Then
+				oMetodo.Invoke(Me, New Object() {sender, e})
 			End If
 		Catch ex As Exception
 			CLN__STD.GestErr(ex, Me, "")
@@ -150,8 +150,8 @@ Partial Public Class CLECTGEST
 	End Sub
 	'------------------------------------------------------------------------------------------------------------------------
 	Public Overridable Sub AfterColUpdate_RIGHE(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs)
-		Dim myChiarim As String
-		Dim m As System.Reflection.MethodInfo
+		Dim strMethodName As String
+		Dim oMetodo As System.Reflection.MethodInfo
 		Try
 			' This removes one marker only, so each skipped Before step cancels exactly one After
 			' step. If a marker is never consumed, the next real change to that column is skipped
@@ -165,12 +165,12 @@ Partial Public Class CLECTGEST
 			ThrowRemoteEvent(New NTSEventArgs("GRIAGG", e.Column.Table.TableName & "§" & e.Column.ColumnName))
 			e.Row.EndEdit()
 			e.Row.EndEdit()
-			myChiarim = "AfterColUpdate_RIGHE_" & e.Column.ColumnName.ToLower
+			strMethodName = "AfterColUpdate_RIGHE_" & e.Column.ColumnName.ToLower
 			' Same lookup by name as in BeforeColUpdate_RIGHE, with the prefix
 			' "AfterColUpdate_RIGHE_".
-			m = Me.GetType.GetMethod(myChiarim)
-			If Not m Is Nothing Then
-				m.Invoke(Me, New Object() {sender, e})
+			oMetodo = Me.GetType.GetMethod(strMethodName)
+			If Not oMetodo Is Nothing Then
+				oMetodo.Invoke(Me, New Object() {sender, e})
 			End If
 		Catch ex As Exception
 			CLN__STD.GestErr(ex, Me, "")
@@ -381,12 +381,4 @@ Partial Public Class CLECTGEST
 		End Try
 	End Function
 	'------------------------------------------------------------------------------------------------------------------------
-#Region "Partial definition"
-#Region "Partial definition - Custom handlers Testata"
-
-#End Region
-#Region "Partial definition - Custom handlers Righe"
-
-#End Region
-#End Region
 End Class

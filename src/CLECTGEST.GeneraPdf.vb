@@ -28,10 +28,10 @@ Partial Public Class CLECTGEST
         InviaFileEmail = False
 
         Dim strErrore As String = ""
-        Dim strOGGMAIL As String = ""
-        Dim strBODYMail As String = ""
+        Dim strOggettoMail As String = ""
+        Dim strCorpoMail As String = ""
         Dim dtbAzienda As New DataTable
-        Dim Stringhe() As String
+        Dim strAllegati() As String
 
         Dim strNome As String = ""
 
@@ -59,7 +59,7 @@ Partial Public Class CLECTGEST
             End If
 
             ' strNomeFile may list several paths separated by "|". Each one becomes an attachment.
-            Stringhe = strNomeFile.Split("|"c)
+            strAllegati = strNomeFile.Split("|"c)
 
             If bAllegaPDF Then
 
@@ -75,9 +75,9 @@ Partial Public Class CLECTGEST
                 Else
 
                     Dim lenOrig As Integer
-                    lenOrig = Stringhe.Length
-                    ReDim Preserve Stringhe(lenOrig)
-                    Stringhe(lenOrig) = strNomeFile
+                    lenOrig = strAllegati.Length
+                    ReDim Preserve strAllegati(lenOrig)
+                    strAllegati(lenOrig) = strNomeFile
 
                 End If
 
@@ -88,8 +88,8 @@ Partial Public Class CLECTGEST
             ' If the company lookup fails, subject and body stay empty and the mail is still sent.
             If oCldGest.ValCodiceDb(strDittaCorrente, strDittaCorrente, "TABANAZ", "S", "", dtbAzienda, "", "", "") Then
 
-                strBODYMail = "Ragione sociale ditta: " & CLN__STD.NTSCStr(dtbAzienda.Rows(0).Item("tb_azrags1")).Trim & " Partita Iva: " & CLN__STD.NTSCStr(dtbAzienda.Rows(0).Item("tb_azpiva"))
-                strOGGMAIL = "Invio Comunicazione Liquidazione IVA - " & CLN__STD.NTSCStr(dtbAzienda.Rows(0).Item("tb_azrags1")).Trim
+                strCorpoMail = "Ragione sociale ditta: " & CLN__STD.NTSCStr(dtbAzienda.Rows(0).Item("tb_azrags1")).Trim & " Partita Iva: " & CLN__STD.NTSCStr(dtbAzienda.Rows(0).Item("tb_azpiva"))
+                strOggettoMail = "Invio Comunicazione Liquidazione IVA - " & CLN__STD.NTSCStr(dtbAzienda.Rows(0).Item("tb_azrags1")).Trim
 
             End If
 
@@ -97,7 +97,7 @@ Partial Public Class CLECTGEST
 
                 ' A failure on the first address returns before the second is tried, so the second
                 ' counts as not sent.
-                oCleSend.InviaMail(strDittaCorrente, strIndirEmail, "", "", strOGGMAIL, Stringhe, False, strBODYMail, strErrore)
+                oCleSend.InviaMail(strDittaCorrente, strIndirEmail, "", "", strOggettoMail, strAllegati, False, strCorpoMail, strErrore)
 
                 If strErrore <> "" Then
 
@@ -113,7 +113,7 @@ Partial Public Class CLECTGEST
 
             If strIndirEmail2.Trim <> "" Then
 
-                oCleSend.InviaMail(strDittaCorrente, strIndirEmail2, "", "", strOGGMAIL, Stringhe, False, strBODYMail, strErrore)
+                oCleSend.InviaMail(strDittaCorrente, strIndirEmail2, "", "", strOggettoMail, strAllegati, False, strCorpoMail, strErrore)
 
                 If strErrore <> "" Then
 
@@ -131,9 +131,6 @@ Partial Public Class CLECTGEST
         Catch ex As Exception
             ' Exceptions are reported and the function returns False.
             CLN__STD.GestErr(ex, Me, "")
-
-        Finally
-
         End Try
 
     End Function
@@ -142,12 +139,12 @@ Partial Public Class CLECTGEST
 
         GeneraPdf = False
 
-        Dim ID_INVIO As String
+        Dim strIdInvio As String
 
         Dim strNomeBase As String = "BSCTGEST.pdf"
 
         Dim strNomeMasterP As String = ""
-        Dim MyFileStream As System.IO.FileStream = Nothing
+        Dim oFileStream As System.IO.FileStream = Nothing
         Dim fileContentBaseP() As Byte = Nothing
 
         Dim PagineP = New System.Collections.ArrayList
@@ -155,22 +152,17 @@ Partial Public Class CLECTGEST
         Dim nPosBegin As Integer = 0
         Dim nPosEnd As Integer = 0
         Dim nPosTemp As Integer = 0
-        Dim nStart1 As Integer = 0
-
-        Dim nStart As Integer = 0
-
         Dim strCodice As String = ""
         Dim strTesto As String = ""
 
-        Dim size As Integer = 0
+        Dim nByte As Integer = 0
 
         Dim dst() As Byte = Nothing
 
         Dim documentoPDF As PdfSharp.Pdf.PdfDocument = New PdfSharp.Pdf.PdfDocument
 
-        Dim bLib As Boolean = False
+        Dim bIncrNum As Boolean = False
         Dim nVal As Integer = 0
-        Dim lett As String = ""
 
         Try
 
@@ -198,12 +190,12 @@ Partial Public Class CLECTGEST
 
             End If
 
-            'Se l'invio è già stato fatto, riuso lo stesso ID_INVIO
+            'Se l'invio è già stato fatto, riuso lo stesso strIdInvio
             If NTSCStr(dsShared.Tables("CTTESTATE").Rows(0).Item("ctt_idinvio")).Trim = "" Then
 
                 'Modifiche per nuovo ID Invio
                 'faccio generare un nuovo ID invio vuoto
-                If Not oCldGest.GetIdInvio(strDittaCorrente, ID_INVIO) Then
+                If Not oCldGest.GetIdInvio(strDittaCorrente, strIdInvio) Then
 
                     GeneraPdf = False
                     Exit Function
@@ -233,9 +225,9 @@ Partial Public Class CLECTGEST
                         ' Under binary comparison, digits sort before uppercase letters, which
                         ' matches the counter's order. The larger ID is then incremented below, so
                         ' the result comes after both.
-                        If strPrimoIdInvio > ID_INVIO Then
+                        If strPrimoIdInvio > strIdInvio Then
 
-                            ID_INVIO = strPrimoIdInvio
+                            strIdInvio = strPrimoIdInvio
 
                         End If
 
@@ -243,36 +235,36 @@ Partial Public Class CLECTGEST
 
                 End If
 
-                'Alla fine del ciclo qui sotto, ID_INVIO diventa quello da memorizzare nel file
+                'Alla fine del ciclo qui sotto, strIdInvio diventa quello da memorizzare nel file
                 For nPosId As Integer = 4 To 1 Step -1
 
-                    bLib = False
+                    bIncrNum = False
 
-                    nVal = Asc(ID_INVIO.Substring(nPosId, 1))
+                    nVal = Asc(strIdInvio.Substring(nPosId, 1))
 
                     If nVal >= 48 And nVal <= 56 Then
 
-                        ID_INVIO = ID_INVIO.Substring(0, nPosId) & Chr(nVal + 1) & ID_INVIO.Substring(nPosId + 1)
-                        bLib = True
+                        strIdInvio = strIdInvio.Substring(0, nPosId) & Chr(nVal + 1) & strIdInvio.Substring(nPosId + 1)
+                        bIncrNum = True
 
                     ElseIf nVal = 57 Then
 
-                        ID_INVIO = ID_INVIO.Substring(0, nPosId) & "A" & ID_INVIO.Substring(nPosId + 1)
-                        bLib = True
+                        strIdInvio = strIdInvio.Substring(0, nPosId) & "A" & strIdInvio.Substring(nPosId + 1)
+                        bIncrNum = True
 
                     ElseIf nVal >= 65 And nVal <= 89 Then
 
-                        ID_INVIO = ID_INVIO.Substring(0, nPosId) & Chr(nVal + 1) & ID_INVIO.Substring(nPosId + 1)
-                        bLib = True
+                        strIdInvio = strIdInvio.Substring(0, nPosId) & Chr(nVal + 1) & strIdInvio.Substring(nPosId + 1)
+                        bIncrNum = True
 
                     ElseIf nVal = 90 Then
 
-                        ID_INVIO = ID_INVIO.Substring(0, nPosId) & "0" & ID_INVIO.Substring(nPosId + 1)
-                        bLib = False
+                        strIdInvio = strIdInvio.Substring(0, nPosId) & "0" & strIdInvio.Substring(nPosId + 1)
+                        bIncrNum = False
 
                     End If
 
-                    If bLib Then
+                    If bIncrNum Then
 
                         Exit For
 
@@ -282,7 +274,7 @@ Partial Public Class CLECTGEST
 
                 ' Positions 1-4 were all Z and have rolled over to 0, so no ID is left under this
                 ' first character.
-                If Not bLib Then
+                If Not bIncrNum Then
 
                     ThrowRemoteEvent(New NTSEventArgs("", oApp.Tr(Me, 131366491815465504, "Raggiunto il numero massimo di ID invio: impossibile generare il file.")))
                     GeneraPdf = False
@@ -294,7 +286,7 @@ Partial Public Class CLECTGEST
 
                 ' Reusing the stored ID gives the same file name as before, so regenerating hits
                 ' the overwrite prompt below.
-                ID_INVIO = NTSCStr(dsShared.Tables("CTTESTATE").Rows(0).Item("ctt_idinvio"))
+                strIdInvio = NTSCStr(dsShared.Tables("CTTESTATE").Rows(0).Item("ctt_idinvio"))
 
             End If
 
@@ -303,7 +295,7 @@ Partial Public Class CLECTGEST
             strNomeFile = strPercorsoParticolare & "\" _
                 & "IT" & IIf(NTSCStr(dsShared.Tables("CTTESTATE").Rows(0).Item("ctt_codfis")).Trim <> "", _
                              NTSCStr(dsShared.Tables("CTTESTATE").Rows(0).Item("ctt_codfis")).Trim, _
-                             NTSCStr(dsShared.Tables("CTTESTATE").Rows(0).Item("ctt_pariva")).Trim).ToString & "_LI_" & ID_INVIO & ".pdf"
+                             NTSCStr(dsShared.Tables("CTTESTATE").Rows(0).Item("ctt_pariva")).Trim).ToString & "_LI_" & strIdInvio & ".pdf"
 
             ' Deleting first stops the run before any page is built if the file is in use.
             If System.IO.File.Exists(strNomeFile) Then
@@ -359,13 +351,13 @@ Partial Public Class CLECTGEST
 
             End If
 
-            MyFileStream = New System.IO.FileStream(strNomeBase, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+            oFileStream = New System.IO.FileStream(strNomeBase, System.IO.FileMode.Open, System.IO.FileAccess.Read)
 
-            ReDim fileContentBaseP(0 To CInt(MyFileStream.Length))
+            ReDim fileContentBaseP(0 To CInt(oFileStream.Length))
 
-            MyFileStream.Read(fileContentBaseP, 0, CInt(MyFileStream.Length))
+            oFileStream.Read(fileContentBaseP, 0, CInt(oFileStream.Length))
 
-            MyFileStream.Close()
+            oFileStream.Close()
 
             ' Placeholders are a "C" plus three digits in the raw template bytes, running up to
             ' the next ")". Each is overwritten in place with exactly as many bytes as it spans,
@@ -376,8 +368,6 @@ Partial Public Class CLECTGEST
 
                     '                                                   Numero(0-9)                           Numero(0-9)                                     Numero(0-9)
                     If (Asc(ChrW(fileContentBaseP(nPosBegin + 3))) > 47 And Asc(ChrW(fileContentBaseP(nPosBegin + 3))) < 58) And (Asc(ChrW(fileContentBaseP(nPosBegin + 2))) > 47 And Asc(ChrW(fileContentBaseP(nPosBegin + 2))) < 58) And (Asc(ChrW(fileContentBaseP(nPosBegin + 1))) > 47 And Asc(ChrW(fileContentBaseP(nPosBegin + 1))) < 58) Then
-
-                        nStart1 = nPosBegin
 
                         nPosTemp = nPosBegin
 
@@ -404,15 +394,13 @@ Partial Public Class CLECTGEST
 
                         strTesto = GeneraPdf_SostituisciTesto_Testata(strCodice, nPosEnd - nPosBegin, dsShared.Tables("CTTESTATE").Rows(0))
 
-                        nPosTemp = nPosBegin
-
                         ' ASCII writes one byte per character, with non-ASCII ones becoming "?",
                         ' so the replacement is exactly nLen bytes.
                         dst = System.Text.Encoding.ASCII.GetBytes(strTesto.ToCharArray)
 
-                        For size = 0 To dst.Length - 1
+                        For nByte = 0 To dst.Length - 1
 
-                            fileContentBaseP(nPosBegin + size) = dst(size)
+                            fileContentBaseP(nPosBegin + nByte) = dst(nByte)
 
                         Next
 
@@ -426,13 +414,13 @@ Partial Public Class CLECTGEST
 
             ' CreateNew throws if a page file with this name already exists, such as one left by a
             ' run that stopped before the cleanup below.
-            MyFileStream = New System.IO.FileStream(strNomeMasterP, System.IO.FileMode.CreateNew)
+            oFileStream = New System.IO.FileStream(strNomeMasterP, System.IO.FileMode.CreateNew)
 
-            MyFileStream.Write(fileContentBaseP, 0, fileContentBaseP.Length)
+            oFileStream.Write(fileContentBaseP, 0, fileContentBaseP.Length)
 
-            MyFileStream.Flush()
+            oFileStream.Flush()
 
-            MyFileStream.Close()
+            oFileStream.Close()
 
             '*** SECONDA PAGINA
 
@@ -455,13 +443,13 @@ Partial Public Class CLECTGEST
 
                 End If
 
-                MyFileStream = New System.IO.FileStream(strNomeBase, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+                oFileStream = New System.IO.FileStream(strNomeBase, System.IO.FileMode.Open, System.IO.FileAccess.Read)
 
-                ReDim fileContentBaseP(0 To CInt(MyFileStream.Length))
+                ReDim fileContentBaseP(0 To CInt(oFileStream.Length))
 
-                MyFileStream.Read(fileContentBaseP, 0, CInt(MyFileStream.Length))
+                oFileStream.Read(fileContentBaseP, 0, CInt(oFileStream.Length))
 
-                MyFileStream.Close()
+                oFileStream.Close()
 
                 For nPosBegin = 0 To fileContentBaseP.Length - 4
 
@@ -469,8 +457,6 @@ Partial Public Class CLECTGEST
 
                         '                                                   Numero(0-9)                           Numero(0-9)                                     Numero(0-9)
                         If (Asc(ChrW(fileContentBaseP(nPosBegin + 3))) > 47 And Asc(ChrW(fileContentBaseP(nPosBegin + 3))) < 58) And (Asc(ChrW(fileContentBaseP(nPosBegin + 2))) > 47 And Asc(ChrW(fileContentBaseP(nPosBegin + 2))) < 58) And (Asc(ChrW(fileContentBaseP(nPosBegin + 1))) > 47 And Asc(ChrW(fileContentBaseP(nPosBegin + 1))) < 58) Then
-
-                            nStart1 = nPosBegin
 
                             nPosTemp = nPosBegin
 
@@ -492,13 +478,11 @@ Partial Public Class CLECTGEST
 
                             strTesto = GeneraPdf_SostituisciTestoCorpo(strCodice, nPosEnd - nPosBegin, dsShared.Tables("CTRIGHE").Rows(i))
 
-                            nPosTemp = nPosBegin
-
                             dst = System.Text.Encoding.ASCII.GetBytes(strTesto.ToCharArray)
 
-                            For size = 0 To dst.Length - 1
+                            For nByte = 0 To dst.Length - 1
 
-                                fileContentBaseP(nPosBegin + size) = dst(size)
+                                fileContentBaseP(nPosBegin + nByte) = dst(nByte)
 
                             Next
 
@@ -510,23 +494,23 @@ Partial Public Class CLECTGEST
 
                 PagineP.Add(strNomeMasterP)
 
-                MyFileStream = New System.IO.FileStream(strNomeMasterP, System.IO.FileMode.CreateNew)
+                oFileStream = New System.IO.FileStream(strNomeMasterP, System.IO.FileMode.CreateNew)
 
-                MyFileStream.Write(fileContentBaseP, 0, fileContentBaseP.Length)
+                oFileStream.Write(fileContentBaseP, 0, fileContentBaseP.Length)
 
-                MyFileStream.Flush()
+                oFileStream.Flush()
 
-                MyFileStream.Close()
+                oFileStream.Close()
 
             Next
 
             Dim documentoPagina As PdfSharp.Pdf.PdfDocument
 
-            For nPosEnd = 0 To PagineP.Count - 1
+            For nFile As Integer = 0 To PagineP.Count - 1
 
                 ' PdfSharp copies pages into another document only when the source is opened in
                 ' Import mode.
-                documentoPagina = PdfSharp.Pdf.IO.PdfReader.Open(PagineP.Item(nPosEnd).ToString, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+                documentoPagina = PdfSharp.Pdf.IO.PdfReader.Open(PagineP.Item(nFile).ToString, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
 
                 For nPagina As Integer = 0 To documentoPagina.PageCount - 1
 
@@ -568,16 +552,16 @@ Partial Public Class CLECTGEST
             End If
 
             ' Page files are deleted only here, so any earlier exit leaves them on disk.
-            For nPosEnd = 0 To PagineP.Count - 1
+            For nFile As Integer = 0 To PagineP.Count - 1
 
-                System.IO.File.Delete(PagineP.Item(nPosEnd).ToString)
+                System.IO.File.Delete(PagineP.Item(nFile).ToString)
 
             Next
 
             ' The ID reaches the header only after the merged PDF is saved. Any earlier exit
             ' leaves it empty, and the next run assigns an ID again. If Salva fails, the PDF stays
             ' on disk anyway.
-            dsShared.Tables("CTTESTATE").Rows(0).Item("ctt_idinvio") = ID_INVIO
+            dsShared.Tables("CTTESTATE").Rows(0).Item("ctt_idinvio") = strIdInvio
 
             If Not Salva(False) Then
 
@@ -592,9 +576,6 @@ Partial Public Class CLECTGEST
 
         Catch ex As Exception
             CLN__STD.GestErr(ex, Me, "")
-
-        Finally
-
         End Try
 
     End Function
@@ -608,7 +589,6 @@ Partial Public Class CLECTGEST
         ' the placeholder instead of leaving the tag text.
         GeneraPdf_SostituisciTesto_Testata = "".PadLeft(nLen)
 
-        Dim pos As Integer = 0
         Dim strOut As String = ""
 
         Try

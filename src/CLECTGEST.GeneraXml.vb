@@ -49,16 +49,16 @@ Partial Public Class CLECTGEST
                     ' The first ID is accepted only at exactly five characters in the ranges 0-9
                     ' or A-Z. Lowercase or any other character makes it ignored without a message.
                     If strPrimoIdInvio.Trim.Length = 5 Then
-                        Dim sValido As Boolean = True
+                        Dim bValido As Boolean = True
                         For Each strChar As String In strPrimoIdInvio
                             nAsciCaratt = Asc(strChar)
                             If Not ((nAsciCaratt >= 48 AndAlso nAsciCaratt <= 57) OrElse (nAsciCaratt >= 65 AndAlso nAsciCaratt <= 90)) Then
-                                sValido = False
+                                bValido = False
                                 Exit For
                             End If
                         Next
 
-                        If sValido = True Then
+                        If bValido = True Then
                             ' This is a binary string comparison. With only digits and uppercase
                             ' letters, it orders IDs the same way the increment does. The chosen
                             ' value is still incremented below, so a first ID of "00100" yields

@@ -1,4 +1,4 @@
-Imports System.math
+Imports System.Math
 
 
 Partial Public Class CLECTGEST
@@ -12,25 +12,24 @@ Partial Public Class CLECTGEST
     Public Overridable Function CompilaVp2Vp3(ByRef dtrLipe As DataRow) As Boolean
         ' Returns False when any GetVp2Vp3 call fails. After an exception GestErr runs and the
         ' function returns its default, False. LogStop runs on every exit.
-        Dim dtbAppo As New DataTable
         Dim StrInizio As String = String.Empty
         Dim strFine As String = String.Empty
         Dim nTotVp2 As Decimal = 0
         Dim nTotVp3 As Decimal = 0
         Dim dsVp2Vp3 As DataSet = New DataSet
-        Dim dawRowsAutofatture() As DataRow = Nothing
+        Dim dtrRegistrazioni() As DataRow = Nothing
 
         Try
 
             If NTSCStr(dtrLipe("tb_lpmentri")) = "M" Then
-                StrInizio = IntSetDate("01/" & NTSCInt(dtrLipe("tb_lipemese")).ToString("00") & "/" & CStr(NTSCInt(dtrLipe("tb_lipeanno")).ToString))
+                StrInizio = IntSetDate("01/" & NTSCInt(dtrLipe("tb_lipemese")).ToString("00") & "/" & NTSCInt(dtrLipe("tb_lipeanno")).ToString)
                 strFine = FineMese(StrInizio)
 
             Else
                 ' In quarterly mode tb_lipemese is read as the quarter's last month: 6 gives 01/04
                 ' to the end of June.
-                StrInizio = IntSetDate("01/" & (NTSCInt(dtrLipe("tb_lipemese")) - 2).ToString("00") & "/" & CStr(NTSCInt(dtrLipe("tb_lipeanno")).ToString))
-                strFine = FineMese(IntSetDate("01/" & NTSCInt(dtrLipe("tb_lipemese")).ToString("00") & "/" & CStr(NTSCInt(dtrLipe("tb_lipeanno")).ToString)))
+                StrInizio = IntSetDate("01/" & (NTSCInt(dtrLipe("tb_lipemese")) - 2).ToString("00") & "/" & NTSCInt(dtrLipe("tb_lipeanno")).ToString)
+                strFine = FineMese(IntSetDate("01/" & NTSCInt(dtrLipe("tb_lipemese")).ToString("00") & "/" & NTSCInt(dtrLipe("tb_lipeanno")).ToString))
 
             End If
 
@@ -71,13 +70,13 @@ Partial Public Class CLECTGEST
 
             If dsVp2Vp3.Tables("VP2").Rows.Count > 0 Or dsVp2Vp3.Tables("VP3").Rows.Count > 0 Then
                 ' Only rows flagged art. 15 whose tb_tipiva is not 4 are logged.
-                dawRowsAutofatture = dsVp2Vp3.Tables("VP2").Select("tb_tipiva <> 4 and tb_art15 = 'S'")
-                For nCount As Integer = 0 To dawRowsAutofatture.Length - 1
-                    strLogArt15NoFuoriCampo &= NTSCDate(dawRowsAutofatture(nCount)("mi_datreg")).ToShortDateString & " / " & NTSCInt(dawRowsAutofatture(nCount)("mi_numreg")) & " / " & NTSCInt(dawRowsAutofatture(nCount)("mi_annpar")) & " / " & NTSCStr(dawRowsAutofatture(nCount)("mi_alfpar")) & " / " & NTSCInt(dawRowsAutofatture(nCount)("MI_NUMPAR")) & vbCrLf
+                dtrRegistrazioni = dsVp2Vp3.Tables("VP2").Select("tb_tipiva <> 4 and tb_art15 = 'S'")
+                For nCount As Integer = 0 To dtrRegistrazioni.Length - 1
+                    strLogArt15NoFuoriCampo &= NTSCDate(dtrRegistrazioni(nCount)("mi_datreg")).ToShortDateString & " / " & NTSCInt(dtrRegistrazioni(nCount)("mi_numreg")) & " / " & NTSCInt(dtrRegistrazioni(nCount)("mi_annpar")) & " / " & NTSCStr(dtrRegistrazioni(nCount)("mi_alfpar")) & " / " & NTSCInt(dtrRegistrazioni(nCount)("MI_NUMPAR")) & vbCrLf
                 Next
-                dawRowsAutofatture = dsVp2Vp3.Tables("VP3").Select("tb_tipiva <> 4 and tb_art15 = 'S'")
-                For nCount As Integer = 0 To dawRowsAutofatture.Length - 1
-                    strLogArt15NoFuoriCampo &= NTSCDate(dawRowsAutofatture(nCount)("mi_datreg")).ToShortDateString & " / " & NTSCInt(dawRowsAutofatture(nCount)("mi_numreg")) & " / " & NTSCInt(dawRowsAutofatture(nCount)("mi_annpar")) & " / " & NTSCStr(dawRowsAutofatture(nCount)("mi_alfpar")) & " / " & NTSCInt(dawRowsAutofatture(nCount)("MI_NUMPAR")) & vbCrLf
+                dtrRegistrazioni = dsVp2Vp3.Tables("VP3").Select("tb_tipiva <> 4 and tb_art15 = 'S'")
+                For nCount As Integer = 0 To dtrRegistrazioni.Length - 1
+                    strLogArt15NoFuoriCampo &= NTSCDate(dtrRegistrazioni(nCount)("mi_datreg")).ToShortDateString & " / " & NTSCInt(dtrRegistrazioni(nCount)("mi_numreg")) & " / " & NTSCInt(dtrRegistrazioni(nCount)("mi_annpar")) & " / " & NTSCStr(dtrRegistrazioni(nCount)("mi_alfpar")) & " / " & NTSCInt(dtrRegistrazioni(nCount)("MI_NUMPAR")) & vbCrLf
                 Next
             End If
 
@@ -86,13 +85,13 @@ Partial Public Class CLECTGEST
             End If
 
             If dsVp2Vp3.Tables("VP2").Rows.Count > 0 Or dsVp2Vp3.Tables("VP3").Rows.Count > 0 Then
-                dawRowsAutofatture = dsVp2Vp3.Tables("VP2").Select("an_ckfe = 'I' or an_ckfe = 'E'")
-                For nCount As Integer = 0 To dawRowsAutofatture.Length - 1
-                    strLogContiEsclusi &= NTSCInt(dawRowsAutofatture(nCount)("an_conto")) & " / " & NTSCStr(dawRowsAutofatture(nCount)("an_descr1")) & " / " & NTSCDate(dawRowsAutofatture(nCount)("mi_datreg")).ToShortDateString & " / " & NTSCInt(dawRowsAutofatture(nCount)("mi_numreg")) & " / " & NTSCInt(dawRowsAutofatture(nCount)("mi_annpar")) & " / " & NTSCStr(dawRowsAutofatture(nCount)("mi_alfpar")) & " / " & NTSCInt(dawRowsAutofatture(nCount)("MI_NUMPAR")) & vbCrLf
+                dtrRegistrazioni = dsVp2Vp3.Tables("VP2").Select("an_ckfe = 'I' or an_ckfe = 'E'")
+                For nCount As Integer = 0 To dtrRegistrazioni.Length - 1
+                    strLogContiEsclusi &= NTSCInt(dtrRegistrazioni(nCount)("an_conto")) & " / " & NTSCStr(dtrRegistrazioni(nCount)("an_descr1")) & " / " & NTSCDate(dtrRegistrazioni(nCount)("mi_datreg")).ToShortDateString & " / " & NTSCInt(dtrRegistrazioni(nCount)("mi_numreg")) & " / " & NTSCInt(dtrRegistrazioni(nCount)("mi_annpar")) & " / " & NTSCStr(dtrRegistrazioni(nCount)("mi_alfpar")) & " / " & NTSCInt(dtrRegistrazioni(nCount)("MI_NUMPAR")) & vbCrLf
                 Next
-                dawRowsAutofatture = dsVp2Vp3.Tables("VP3").Select("an_ckfe = 'I' or an_ckfe = 'E'")
-                For nCount As Integer = 0 To dawRowsAutofatture.Length - 1
-                    strLogContiEsclusi &= NTSCInt(dawRowsAutofatture(nCount)("an_conto")) & " / " & NTSCStr(dawRowsAutofatture(nCount)("an_descr1")) & " / " & NTSCDate(dawRowsAutofatture(nCount)("mi_datreg")).ToShortDateString & " / " & NTSCInt(dawRowsAutofatture(nCount)("mi_numreg")) & " / " & NTSCInt(dawRowsAutofatture(nCount)("mi_annpar")) & " / " & NTSCStr(dawRowsAutofatture(nCount)("mi_alfpar")) & " / " & NTSCInt(dawRowsAutofatture(nCount)("MI_NUMPAR")) & vbCrLf
+                dtrRegistrazioni = dsVp2Vp3.Tables("VP3").Select("an_ckfe = 'I' or an_ckfe = 'E'")
+                For nCount As Integer = 0 To dtrRegistrazioni.Length - 1
+                    strLogContiEsclusi &= NTSCInt(dtrRegistrazioni(nCount)("an_conto")) & " / " & NTSCStr(dtrRegistrazioni(nCount)("an_descr1")) & " / " & NTSCDate(dtrRegistrazioni(nCount)("mi_datreg")).ToShortDateString & " / " & NTSCInt(dtrRegistrazioni(nCount)("mi_numreg")) & " / " & NTSCInt(dtrRegistrazioni(nCount)("mi_annpar")) & " / " & NTSCStr(dtrRegistrazioni(nCount)("mi_alfpar")) & " / " & NTSCInt(dtrRegistrazioni(nCount)("MI_NUMPAR")) & vbCrLf
                 Next
             End If
 
@@ -115,14 +114,11 @@ Partial Public Class CLECTGEST
     Public Overridable Sub InserisciRiga(ByVal dtrTablipe As DataRow, ByVal nRow As Integer, ByRef ds As DataSet)
         ' Appends one CTRIGHE row built from dtrTablipe. ds comes back as Nothing only when the
         ' fourth-quarter number cannot be set.
-        Dim nIvaDovutaIvaDetratta As Decimal = 0
-        Dim nIvaDaDb As Decimal = 0
         Dim nTrimest As Integer = 0
         Dim dtbAnazi As New DataTable
         Dim nIvaVersataGruppo As Decimal = 0
         Dim nIvaAcreditataGruppo As Decimal = 0
         Dim ndb As Decimal = 0
-        Dim ncr As Decimal = 0
         Dim nEstromImposte As Decimal
         Dim dtbAppoggio As New DataTable
 
@@ -133,7 +129,7 @@ Partial Public Class CLECTGEST
                 .Item("ctr_progr") = nProgr
                 .Item("ctr_annoimp") = nAnno
                 ' ctr_modulo is nRow plus one, taken as absolute: 0 gives 1.
-                .Item("ctr_modulo") = Math.Abs(NTSCInt(nRow) + 1)
+                .Item("ctr_modulo") = Math.Abs(nRow + 1)
                 'carica mese o trimestre
                 Select Case strPeriodicita
                     Case "M"

@@ -117,8 +117,8 @@ Partial Public Class CLECTGEST
                     strDatoFormattato = Right(strDatoFormattato, nLen)
                     strTmp = "".PadLeft(nLen - Len(strDatoFormattato)) & strDatoFormattato
             End Select
-        Catch Err As Exception
-            GestErr(Err, Me, "")
+        Catch ex As Exception
+            GestErr(ex, Me, "")
         End Try
         Return strTmp
     End Function
@@ -141,8 +141,8 @@ Partial Public Class CLECTGEST
             ' Drops the space added after the last character.
             strTmp = Left(strTmp, strTmp.Length - 1)
             AggiungiSpazi = strTmp
-        Catch Err As Exception
-            GestErr(Err, Me, "")
+        Catch ex As Exception
+            GestErr(ex, Me, "")
             Exit Function
         End Try
     End Function
@@ -168,10 +168,10 @@ Partial Public Class CLECTGEST
                     strTmp = "- " & strTmp
                 End If
             End If
-        Catch Err As Exception
+        Catch ex As Exception
             ' On failure an empty string comes back, and the caller's Substring then throws. Its
             ' own handler leaves the field blank.
-            GestErr(Err, Me, "")
+            GestErr(ex, Me, "")
         End Try
         Return strTmp
     End Function

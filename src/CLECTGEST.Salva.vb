@@ -233,13 +233,13 @@ Partial Public Class CLECTGEST
         ApriZoom = False
         Dim bret As Boolean = False
         Dim dt As New DataTable
-        Dim obj As New CLEGROUPBY
+        Dim oGroupBy As New CLEGROUPBY
         Try
             bret = oCldGest.ApriZoom(strDittaCorrente, ds)
             If bret = True Then
                 ' Grouping collapses the query rows to one per progr, descr and year before the
                 ' table replaces ZOOM. If the load fails, ds is left as it was.
-                obj.NTSGroupBy(ds.Tables("ZOOM"), dt, "ctt_progr, ctt_descr, ctt_annoimp, xx_periodicita", "", "ctt_progr, ctt_descr, ctt_annoimp")
+                oGroupBy.NTSGroupBy(ds.Tables("ZOOM"), dt, "ctt_progr, ctt_descr, ctt_annoimp, xx_periodicita", "", "ctt_progr, ctt_descr, ctt_annoimp")
                 ds.Tables.Remove("ZOOM")
                 dt.TableName = "ZOOM"
                 ds.Tables.Add(dt)

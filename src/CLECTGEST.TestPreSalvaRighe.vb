@@ -184,7 +184,7 @@ Partial Public Class CLECTGEST
 
 
             ' When a controlling company's VAT number is present, a previous debt needs 'Ultimo
-            ' mese' to be set. The check at 174 then also requires the row's month to be later
+            ' mese' to be set. The next check then also requires the row's month to be later
             ' than that month.
             If (NTSCDec(oRigaRif.Item("ctr_debprec")) <> 0) And (NTSCInt(dsShared.Tables("CTTESTATE").Rows(0).Item("ctt_ultmese")) = 0) Then
 
@@ -240,7 +240,7 @@ Partial Public Class CLECTGEST
 
                If nRisp.RetValue = "YES" Then
 
-                  ' This must run before the credit is cleared at 216; otherwise 0 would be added.
+                  ' This must run before the credit is cleared below; otherwise 0 would be added.
                   ' Example: a prior-year credit of 300 plus a previous credit of 50 gives 350.
                   oRigaRif.Item("ctr_credannoprec") = NTSCDec(drvRighe(i).Item("ctr_credannoprec")) + NTSCDec(drvRighe(i).Item("ctr_credprec"))
 
@@ -316,7 +316,7 @@ Partial Public Class CLECTGEST
 
                ' Example: IVA dovuta 1000 + debito precedente 50 - credito precedente 200 -
                ' credito anno precedente 100 - ctr_versautoue 150 = 600. A tax credit of 600
-               ' passes and 601 is rejected. When the sum is 0 or less, the check at 276 has
+               ' passes and 601 is rejected. When the sum is 0 or less, the check above has
                ' already rejected any non-zero tax credit.
                If NTSCDec(oRigaRif.Item("ctr_credimposta")) > NTSCDec(oRigaRif.Item("ctr_ivadovuta")) _
                      + NTSCDec(oRigaRif.Item("ctr_debprec")) - NTSCDec(oRigaRif.Item("ctr_credprec")) _
@@ -430,7 +430,7 @@ Partial Public Class CLECTGEST
          TestPreSalvaRighe = True
 
       Catch ex As Exception
-         ' After GestErr handles the error, the method exits and returns the False set at 22.
+         ' After GestErr handles the error, the method exits and returns the False set at the top.
          GestErr(ex, Me, "")
          Exit Function
       End Try

@@ -20,7 +20,6 @@ Partial Public Class CLECTGEST
         'Test sulla testata della comunicazione CTTESTATE prima di salvare e andare in transazione
         Dim oDrw As DataRow
         Dim odtbAziende As New DataTable
-        Dim odtbCtftab As New DataTable
         Dim oEArgs As NTSEventArgs
 
         Try
@@ -330,10 +329,6 @@ Partial Public Class CLECTGEST
             If Not odtbAziende Is Nothing Then
                 odtbAziende.Clear()
                 odtbAziende.Dispose()
-            End If
-            If Not odtbCtftab Is Nothing Then
-                odtbCtftab.Clear()
-                odtbCtftab.Dispose()
             End If
         End Try
     End Function

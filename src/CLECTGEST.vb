@@ -471,8 +471,8 @@ Partial Public Class CLECTGEST
          ' Without merging, each extracted settlement becomes one row, and its index is passed
          ' along.
          If Not bAccorpaMeseTrim Then
-            For myr As Integer = 0 To dttTemp.Rows.Count - 1
-               InserisciRiga(dttTemp.Rows(myr), myr, ds)
+            For nRiga As Integer = 0 To dttTemp.Rows.Count - 1
+               InserisciRiga(dttTemp.Rows(nRiga), nRiga, ds)
             Next
          Else
             InserisciRigheAccorpa(dttTemp, ds)
