@@ -98,18 +98,18 @@ Public Class FRMCTAPRI
     End Sub
 
     Public Overridable Sub Zoom()
-        Dim Zoom As FRMCTZOOM = Nothing
+        Dim frZoom As FRMCTZOOM = Nothing
         Dim oParam As New CLE__CLDP
         Try
             ' F5 opens the lookup only while the run number field has focus.
             If edProgr.Focused Then
-                Zoom = NTSNewFormModal("FRMCTZOOM")
-                Zoom.Init(oMenu, oParam, DittaCorrente, Nothing)
+                frZoom = NTSNewFormModal("FRMCTZOOM")
+                frZoom.Init(oMenu, oParam, DittaCorrente, Nothing)
 
-                Zoom.InitEntity(oCleGest)
-                Zoom.ShowDialog()
+                frZoom.InitEntity(oCleGest)
+                frZoom.ShowDialog()
 
-                If Zoom.bAnnullato Then
+                If frZoom.bAnnullato Then
                     Exit Sub
                 End If
 
@@ -126,10 +126,10 @@ Public Class FRMCTAPRI
         Finally
             ' The Finally block also runs on the early Exit Sub, so a cancelled lookup form is
             ' still disposed.
-            If Not Zoom Is Nothing Then
-                Zoom.Dispose()
+            If Not frZoom Is Nothing Then
+                frZoom.Dispose()
             End If
-            Zoom = Nothing
+            frZoom = Nothing
         End Try
     End Sub
 

@@ -62,8 +62,7 @@ Public Class FRMCTFILE
         InitControlsBeginEndInit(Me, True)
 
     End Sub
-    Public Overridable Sub FRMCTNUOV_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim dttEsit As New DataTable
+    Public Overridable Sub FRMCTFILE_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
             InitControls()

@@ -34,7 +34,6 @@ Partial Public Class FRMCTGEST
     Handles tlbNuovo.ItemClick
 
         Dim fr As FRMCTNUOV = Nothing
-        Dim strMsg As String = ""
         ' The communication on screen: a refused Nuovo gives it back to the entity.
         Dim dsAperto As DataSet = dsGest
         Dim nProgrAperto As Integer, nAnnoAperto As Integer
@@ -214,22 +213,22 @@ Partial Public Class FRMCTGEST
             strTmpParam = NTSCStr(dsGest.Tables("CTTESTATE").Rows(0).Item("ctt_param"))
             If strTmpParam.Trim <> "" Then
 
-                Dim nValpar As Integer = strTmpParam.IndexOf("VP2")
+                Dim nPosVp As Integer = strTmpParam.IndexOf("VP2")
                 ' bVp2DtComiva is set when "competenza" appears anywhere at or after the first
                 ' "VP2" in the extraction parameters, not only inside the VP2 entry.
-                Dim nValp As Integer = If(nValpar = -1, -1, strTmpParam.IndexOf("competenza", nValpar))
+                Dim nPosCompetenza As Integer = If(nPosVp = -1, -1, strTmpParam.IndexOf("competenza", nPosVp))
 
 
-                If nValp <> -1 Then
+                If nPosCompetenza <> -1 Then
                     oCleGest.bVp2DtComiva = True
                 End If
 
-                nValpar = strTmpParam.IndexOf("VP3")
+                nPosVp = strTmpParam.IndexOf("VP3")
                 ' The same search for VP3. The start index is the first "VP3", so a "competenza"
                 ' written after it is enough to set the flag.
-                nValp = If(nValpar = -1, -1, strTmpParam.IndexOf("competenza", nValpar))
+                nPosCompetenza = If(nPosVp = -1, -1, strTmpParam.IndexOf("competenza", nPosVp))
 
-                If nValp <> -1 Then
+                If nPosCompetenza <> -1 Then
                     oCleGest.bVp3DtComiva = True
                 End If
 
@@ -280,7 +279,7 @@ Partial Public Class FRMCTGEST
 
         Try
             'SE LA GRIGLIA E' VUOTA NON RIPRISTINARE
-            If CType(grvTestate, NTSGridView).NTSGetCurrentDataRow Is Nothing Then Exit Sub
+            If grvTestate.NTSGetCurrentDataRow Is Nothing Then Exit Sub
 
             ' Nothing is asked when neither header nor rows have changes.
             If Not (oCleGest.bTestataHasChanges _
@@ -300,9 +299,9 @@ Partial Public Class FRMCTGEST
                 ' The header is restored before the rows, each through its own binding source
                 ' position and filter.
                 Call oCleGest.Ripristina(dcTestate.Position, dcTestate.Filter, False)
-                CType(grvTestate, NTSGridView).NTSRipristinaRigaCorrenteAfter()
+                grvTestate.NTSRipristinaRigaCorrenteAfter()
                 Call oCleGest.Ripristina(dcRighe.Position, dcRighe.Filter, True)
-                CType(grvRighe, NTSGridView).NTSRipristinaRigaCorrenteAfter()
+                grvRighe.NTSRipristinaRigaCorrenteAfter()
 
                 If bNew Then
                     Call SetStato(enumStato.VUOTO)
@@ -324,12 +323,12 @@ Partial Public Class FRMCTGEST
             If oCleGest.bTestataHasChanges _
                     OrElse oCleGest.bRigheHasChanges Then Exit Sub
 
-            If grvRighe.Focused And CType(grvRighe, NTSGridView).NTSGetCurrentDataRow Is Nothing Then Exit Sub
+            If grvRighe.Focused And grvRighe.NTSGetCurrentDataRow Is Nothing Then Exit Sub
 
             ' A current row must exist before the delete loop, because NTSDeleteRigaCorrente
             ' always works on the current row.
-            If CType(grvRighe, NTSGridView).NTSGetCurrentDataRow Is Nothing Then
-                CType(grvRighe, NTSGridView).MoveFirst()
+            If grvRighe.NTSGetCurrentDataRow Is Nothing Then
+                grvRighe.MoveFirst()
             End If
 
 
@@ -341,14 +340,14 @@ Partial Public Class FRMCTGEST
             '*****************************************************
             '***** Cancellazione riga testata
             '******************************************************
-            If Not CType(grvTestate, NTSGridView).NTSDeleteRigaCorrente(dcTestate, False, Nothing) Then Exit Sub
+            If Not grvTestate.NTSDeleteRigaCorrente(dcTestate, False, Nothing) Then Exit Sub
 
             '*****************************************************
             '***** Cancellazione riga dettaglio
             '******************************************************
 
             For i As Integer = 0 To dsGest.Tables("CTRIGHE").Rows.Count - 1
-                If Not CType(grvRighe, NTSGridView).NTSDeleteRigaCorrente(dcRighe, False, Nothing) Then Exit Sub
+                If Not grvRighe.NTSDeleteRigaCorrente(dcRighe, False, Nothing) Then Exit Sub
             Next
             '****************************************************
             If Not oCleGest.Salva(True) Then Exit Sub
@@ -370,7 +369,7 @@ Partial Public Class FRMCTGEST
             ' New rows are added only while the rows grid has focus.
             If Not grvRighe.Focused Then Exit Sub
 
-            Call CType(grvRighe, NTSGridView).NTSNuovo("")
+            Call grvRighe.NTSNuovo("")
 
         Catch ex As Exception
             GestErr(ex, Me, "")
@@ -381,13 +380,13 @@ Partial Public Class FRMCTGEST
     Public Overridable Sub tlbRecordRipristina_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) _
     Handles tlbRecordRipristina.ItemClick
         Try
-            If Not grRighe.Focused Or CType(grvRighe, NTSGridView).NTSGetCurrentDataRow Is Nothing Then Exit Sub
+            If Not grRighe.Focused Or grvRighe.NTSGetCurrentDataRow Is Nothing Then Exit Sub
 
             ' The second argument is True when the toolbar raised the event and False when the
             ' handler is called from code with no sender.
-            If CType(grvRighe, NTSGridView).NTSRipristinaRigaCorrenteBefore(dcRighe, IIf(sender Is Nothing, False, True)) Then
+            If grvRighe.NTSRipristinaRigaCorrenteBefore(dcRighe, IIf(sender Is Nothing, False, True)) Then
                 Call oCleGest.Ripristina(dcRighe.Position, dcRighe.Filter, True)
-                CType(grvRighe, NTSGridView).NTSRipristinaRigaCorrenteAfter()
+                grvRighe.NTSRipristinaRigaCorrenteAfter()
             End If
 
         Catch ex As Exception
@@ -401,15 +400,15 @@ Partial Public Class FRMCTGEST
 
             ' Row deletion works only from the focused rows grid.
             If Not grvRighe.Focused Then Exit Sub
-            If CType(grvRighe, NTSGridView).NTSGetCurrentDataRow Is Nothing Then
+            If grvRighe.NTSGetCurrentDataRow Is Nothing Then
                 oApp.MsgBoxErr(oApp.Tr(Me, 131352729647321286, "Posizionarsi prima sulla riga da cancellare."))
                 Exit Sub
             End If
 
             ' Only rows with no pending edits can be deleted. Added or modified rows must be saved
             ' or restored first.
-            If CType(grvRighe, NTSGridView).NTSGetCurrentDataRow.RowState = DataRowState.Added _
-                            Or CType(grvRighe, NTSGridView).NTSGetCurrentDataRow.RowState = DataRowState.Modified Then Exit Sub
+            If grvRighe.NTSGetCurrentDataRow.RowState = DataRowState.Added _
+                            Or grvRighe.NTSGetCurrentDataRow.RowState = DataRowState.Modified Then Exit Sub
 
             ' A communication must keep at least one row. Removing the last one is done by
             ' deleting the whole communication.
@@ -420,7 +419,7 @@ Partial Public Class FRMCTGEST
 
             Me.Cursor = Cursors.WaitCursor
 
-            If Not CType(grvRighe, NTSGridView).NTSDeleteRigaCorrente(dcRighe, True, Nothing) Then Exit Sub
+            If Not grvRighe.NTSDeleteRigaCorrente(dcRighe, True, Nothing) Then Exit Sub
 
             If Not oCleGest.Salva(True) Then Exit Sub
 

@@ -72,8 +72,8 @@ Partial Public Class FRMCTGEST
     ' the Catch does not rethrow.
     Me.InitControlsBeginEndInit(Me, False)
 
-    Dim dtMois As New DataTable
-    Dim dtMets As New DataTable
+    Dim dttEventiEcc As New DataTable
+    Dim dttMetodi As New DataTable
 
     Try
       ' Glyph loading errors are swallowed so that a missing image never stops the grid and field
@@ -126,33 +126,33 @@ Partial Public Class FRMCTGEST
 
       ' The code column is Short and is bound as the combo value member, so stored values must be
       ' 0, 1, 2 or 9.
-      dtMois.Columns.Add("cod", GetType(Short))
-      dtMois.Columns.Add("val", GetType(String))
+      dttEventiEcc.Columns.Add("cod", GetType(Short))
+      dttEventiEcc.Columns.Add("val", GetType(String))
 
-      dtMois.Rows.Add(New Object() {0, "No eventi ecc."})
-      dtMois.Rows.Add(New Object() {1, "Eventi ecc. 1"})
-      dtMois.Rows.Add(New Object() {2, "Eventi ecc. 2"})
-      dtMois.Rows.Add(New Object() {9, "Eventi ecc. 9"})
+      dttEventiEcc.Rows.Add(New Object() {0, "No eventi ecc."})
+      dttEventiEcc.Rows.Add(New Object() {1, "Eventi ecc. 1"})
+      dttEventiEcc.Rows.Add(New Object() {2, "Eventi ecc. 2"})
+      dttEventiEcc.Rows.Add(New Object() {9, "Eventi ecc. 9"})
 
       ' The lookup rows are accepted so that they are not seen as pending additions.
-      dtMois.AcceptChanges()
+      dttEventiEcc.AcceptChanges()
 
-      dtMets.Columns.Add("cod", GetType(Short))
-      dtMets.Columns.Add("val", GetType(String))
+      dttMetodi.Columns.Add("cod", GetType(Short))
+      dttMetodi.Columns.Add("val", GetType(String))
 
-      dtMets.Rows.Add(New Object() {0, "Non impostato"})
-      dtMets.Rows.Add(New Object() {1, "Storico"})
-      dtMets.Rows.Add(New Object() {2, "Previsionale"})
-      dtMets.Rows.Add(New Object() {3, "Analitico"})
-      dtMets.Rows.Add(New Object() {4, "Telecom, acqua, energia elettrica, raccolta e smaltimento rifiuti, ecc."})
+      dttMetodi.Rows.Add(New Object() {0, "Non impostato"})
+      dttMetodi.Rows.Add(New Object() {1, "Storico"})
+      dttMetodi.Rows.Add(New Object() {2, "Previsionale"})
+      dttMetodi.Rows.Add(New Object() {3, "Analitico"})
+      dttMetodi.Rows.Add(New Object() {4, "Telecom, acqua, energia elettrica, raccolta e smaltimento rifiuti, ecc."})
 
-      dtMets.AcceptChanges()
+      dttMetodi.AcceptChanges()
 
       Me.ctr_modulo.NTSSetParamNUM(oMenu, oApp.Tr(Me, 131352577646273893, "Modello"), "0", 2, 0, 99)
       Me.ctr_mese.NTSSetParamNUM(oMenu, oApp.Tr(Me, 131352577646429893, "Mese"), "0", 2, 0, 99)
       Me.ctr_trimestre.NTSSetParamNUM(oMenu, oApp.Tr(Me, 131352577646585893, "Trimestre"), "0", 1, 0, 9)
       Me.ctr_subforn.NTSSetParamCHK(oMenu, oApp.Tr(Me, 131352577646741893, "Subfornitura"), "S", "N")
-      Me.ctr_eventiecc.NTSSetParamCMB(oMenu, oApp.Tr(Me, 131352577646897893, "Eventi eccezionali"), dtMois, "val", "cod")
+      Me.ctr_eventiecc.NTSSetParamCMB(oMenu, oApp.Tr(Me, 131352577646897893, "Eventi eccezionali"), dttEventiEcc, "val", "cod")
       Me.ctr_opstraor.NTSSetParamCHK(oMenu, oApp.Tr(Me, 131666166359943393, "Operazioni straordinarie"), "S", "N")
       Me.ctr_totoperatt.NTSSetParamNUM(oMenu, oApp.Tr(Me, 131352577647053893, "Totale operazioni attive"), oApp.FormatImporti, 15)
       Me.ctr_totoperpass.NTSSetParamNUM(oMenu, oApp.Tr(Me, 131352577647209893, "Totale operazioni passive"), oApp.FormatImporti, 15)
@@ -166,7 +166,7 @@ Partial Public Class FRMCTGEST
       Me.ctr_versautoue.NTSSetParamNUM(oMenu, oApp.Tr(Me, 131352577648457893, "Versamenti auto UE"), oApp.FormatImporti, 15)
       Me.ctr_credimposta.NTSSetParamNUM(oMenu, oApp.Tr(Me, 131352577648613893, "Crediti d'imposta"), oApp.FormatImporti, 15)
       Me.ctr_interdov.NTSSetParamNUM(oMenu, oApp.Tr(Me, 131352577648769893, "Interessi dovuti"), oApp.FormatImporti, 15)
-      Me.ctr_metodo.NTSSetParamCMB(oMenu, oApp.Tr(Me, 131666166678595255, "Meotodo acconto"), dtMets, "val", "cod")
+      Me.ctr_metodo.NTSSetParamCMB(oMenu, oApp.Tr(Me, 131666166678595255, "Meotodo acconto"), dttMetodi, "val", "cod")
       Me.ctr_accdov.NTSSetParamNUM(oMenu, oApp.Tr(Me, 131352577648925893, "Acconto dovuto"), oApp.FormatImporti, 15)
       Me.ctr_impvers.NTSSetParamNUM(oMenu, oApp.Tr(Me, 131352577649081893, "Importo da versare"), oApp.FormatImporti, 15)
       Me.ctr_impcred.NTSSetParamNUM(oMenu, oApp.Tr(Me, 131352577649237893, "Importo a credito"), oApp.FormatImporti, 15)
@@ -213,7 +213,7 @@ Partial Public Class FRMCTGEST
       InitControls()
       ' The state is set before the table check, so it is already in place if the form closes
       ' early.
-      SetStato(0)
+      SetStato(enumStato.VUOTO)
 
 
       ' When the tables are missing the form closes even if no message was given, since sErr may

@@ -87,7 +87,6 @@ Public Class FRMCTNUOV
 '============================== EVENTI FORM ==============================
 
     Public Overridable Sub FRMCTNUOV_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
-        Dim dttAzienda As New Data.DataTable
         Try
             InitControls()
             CaricaCombo()
@@ -148,18 +147,18 @@ Public Class FRMCTNUOV
                     Height = MinimumSize.Height
                 Else
                     pnDichiarante.Visible = True
-                    Dim CodFis As String
+                    Dim strRecente As String
                     ' CodFisDich and CodCarica are stored per database, with the database name as
                     ' a key prefix. If the prefixed key is empty, the older unprefixed key is read
                     ' as a fallback. CodFisSoc and FirmaDich are shared by all databases.
-                    CodFis = oMenu.GetSettingBus("BSCTGEST", "RECENT", ".", oApp.Db.Nome & "_CodFisDich", "", " ", "")
-                    If CodFis.Trim = "" Then CodFis = oMenu.GetSettingBus("BSCTGEST", "RECENT", ".", "CodFisDich", "", " ", "")
-                    edCodFisDich.Text = CodFis
-                    CodFis = oMenu.GetSettingBus("BSCTGEST", "RECENT", ".", oApp.Db.Nome & "_CodCarica", "0", " ", "0")
+                    strRecente = oMenu.GetSettingBus("BSCTGEST", "RECENT", ".", oApp.Db.Nome & "_CodFisDich", "", " ", "")
+                    If strRecente.Trim = "" Then strRecente = oMenu.GetSettingBus("BSCTGEST", "RECENT", ".", "CodFisDich", "", " ", "")
+                    edCodFisDich.Text = strRecente
+                    strRecente = oMenu.GetSettingBus("BSCTGEST", "RECENT", ".", oApp.Db.Nome & "_CodCarica", "0", " ", "0")
                     ' "0" is the blank carica and means nothing was saved under the per-database
                     ' key.
-                    If CodFis = "0" Then CodFis = oMenu.GetSettingBus("BSCTGEST", "RECENT", ".", "CodCarica", "0", " ", "0")
-                    cbCodCarica.SelectedValue = CodFis
+                    If strRecente = "0" Then strRecente = oMenu.GetSettingBus("BSCTGEST", "RECENT", ".", "CodCarica", "0", " ", "0")
+                    cbCodCarica.SelectedValue = strRecente
                     edCodFisSoc.Text = oMenu.GetSettingBus("BSCTGEST", "RECENT", ".", "CodFisSoc", "", " ", "")
                     ckFirmaDich.Checked = oMenu.GetSettingBus("BSCTGEST", "RECENT", ".", "FirmaDich", "0", " ", "0")
                 End If

@@ -54,20 +54,20 @@ Partial Public Class FRMCTSTOT
     Public Overridable Sub InitControls()
         InitControlsBeginEndInit(Me, False)
 
-        Dim dtValVp2 As New DataTable(), dtMesi As DataTable = New DataTable
+        Dim dttTipoReg As New DataTable(), dtMesi As DataTable = New DataTable
         Try
             Me.tlbApriRegistrazione.GlyphPath = oApp.ChildImageDir & "\open.png"
             Me.tlbEsci.GlyphPath = oApp.ChildImageDir & "\exit.png"
 
             'Static Data
 
-            dtValVp2.Columns.Add("cod", GetType(String))
-            dtValVp2.Columns.Add("val", GetType(String))
+            dttTipoReg.Columns.Add("cod", GetType(String))
+            dttTipoReg.Columns.Add("val", GetType(String))
 
             ' These codes are the values the register-type combo columns match against.
-            dtValVp2.Rows.Add("A", "Acquisti")
-            dtValVp2.Rows.Add("V", "Vendite")
-            dtValVp2.Rows.Add("C", "Corrispettivi")
+            dttTipoReg.Rows.Add("A", "Acquisti")
+            dttTipoReg.Rows.Add("V", "Vendite")
+            dttTipoReg.Rows.Add("C", "Corrispettivi")
 
             ' The code column is typed Integer, so the "1".."12" strings are stored as integers.
             ' This lets the combos match numeric month values.
@@ -95,7 +95,7 @@ Partial Public Class FRMCTSTOT
             mi3_numreg.NTSSetParamNUM(oMenu, oApp.Tr(Me, 132137236389734850, "Numero registrazione VP3"), "0", 9, 0, 999999999)
             mi3_causale.NTSSetParamNUM(oMenu, oApp.Tr(Me, 132137236389891068, "Causale VP3"), "0", 4, 0, 9999)
             xx3_causale.NTSSetParamSTR(oMenu, oApp.Tr(Me, 132137236390047288, "Descrizione causale VP3"), 0, True)
-            mi3_tregiva.NTSSetParamCMB(oMenu, oApp.Tr(Me, 132137236390203512, "Tipo registrazione IVA VP3"), dtValVp2, "val", "cod")
+            mi3_tregiva.NTSSetParamCMB(oMenu, oApp.Tr(Me, 132137236390203512, "Tipo registrazione IVA VP3"), dttTipoReg, "val", "cod")
             mi3_nregiva.NTSSetParamNUM(oMenu, oApp.Tr(Me, 132137236390359726, "Numero registro IVA VP3"), "0", 4, 0, 9999)
             mi3_imponib.NTSSetParamNUM(oMenu, oApp.Tr(Me, 132137236390515934, "Imponibile VP3"), "#,##0.00", 15)
             xx3_mesecomiva.NTSSetParamCMB(oMenu, oApp.Tr(Me, 132149312442568275, "Mese competenza VP3"), dtMesi, "val", "cod")
@@ -112,7 +112,7 @@ Partial Public Class FRMCTSTOT
             xx2_contocf.NTSSetParamSTR(oMenu, oApp.Tr(Me, 132137236391921886, "Descrizione conto VP2"), 0, True)
             mi2_causale.NTSSetParamNUM(oMenu, oApp.Tr(Me, 132137236392078082, "Causale VP2"), "0", 4, 0, 9999)
             xx2_causale.NTSSetParamSTR(oMenu, oApp.Tr(Me, 132137236392234300, "Descrizione causale VP2"), 0, True)
-            mi2_tregiva.NTSSetParamCMB(oMenu, oApp.Tr(Me, 132137236392390582, "Tipo registro IVA VP2"), dtValVp2, "val", "cod")
+            mi2_tregiva.NTSSetParamCMB(oMenu, oApp.Tr(Me, 132137236392390582, "Tipo registro IVA VP2"), dttTipoReg, "val", "cod")
             mi2_nregiva.NTSSetParamNUM(oMenu, oApp.Tr(Me, 132137236392546739, "Numero registro IVA VP2"), "0", 4, 0, 9999)
             mi2_imponib.NTSSetParamNUM(oMenu, oApp.Tr(Me, 132137236392859174, "Imponibile VP2"), "#,##0.00", 15)
             xx2_mesecomiva.NTSSetParamCMB(oMenu, oApp.Tr(Me, 132149312548306462, "Mese competenza VP2"), dtMesi, "val", "cod")

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports SytaVan.CLN__STD
-Imports sytaVan.CLE__APP
+Imports SytaVan.CLE__APP
 Imports System.Windows.Forms
 
 Partial Public Class FRMCTZOOM
@@ -77,7 +77,6 @@ Partial Public Class FRMCTZOOM
             NTSScriptExec("InitControls", Me, Nothing)
         Catch ex As Exception
             Call GestErr(ex, Me)
-        Finally
         End Try
 
         Call InitControlsBeginEndInit(Me, True)
@@ -123,7 +122,6 @@ Partial Public Class FRMCTZOOM
 
         ' restituisco il record selezionato
 
-        Dim t As New DataTable()
 
         Try
 
@@ -158,7 +156,7 @@ Partial Public Class FRMCTZOOM
             Call GestErr(ex, Me)
         End Try
     End Sub
-    Public Overridable Sub eddescr_ValidatedAndChanged(ByVal sender As Object, e As EventArgs) Handles edDescr.ValidatedAndChanged
+    Public Overridable Sub edDescr_ValidatedAndChanged(ByVal sender As Object, e As EventArgs) Handles edDescr.ValidatedAndChanged
         Try
             If edDescr.Text.Trim = "" Then
                 dcZoom.Filter = ""
