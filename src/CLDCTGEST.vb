@@ -67,10 +67,9 @@ Public Class CLDCTGEST
 
         Dim strSQL As String = ""
         Dim rec As New DataTable
-        Dim cn As DbConnection = Nothing
         Dim nExe As Integer = 0
         Dim bNvarchar As Boolean = False
-        Dim lCodUt As Integer = 0
+        Dim nMaxOrdine As Integer = 0
 
         Try
             strError = ""
@@ -174,13 +173,13 @@ Public Class CLDCTGEST
                 strSQL = " select max(ot_order) as max from ordertbl "
                 rec = OpenRecordset(strSQL)
                 If rec.Rows.Count > 0 Then
-                    lCodUt = NTSCInt(rec.Rows(0)("max"))
+                    nMaxOrdine = NTSCInt(rec.Rows(0)("max"))
                 Else
                     strError = strError & oApp.Tr(Me, 131498740720437434, "Errore durante la creazione della tabella CTTESTATE" & vbCrLf & "(tabella creata correttamente, ma non aggiunta alla ORDERTBL).")
                     Return False
                 End If
                 strSQL = " INSERT INTO ordertbl (ot_order, ot_nometab, ot_descr, ot_instid, ot_sw, ot_perditta, ot_istmp, ot_aggiorna) " &
-                         " VALUES (" & lCodUt + 1 & ", '" & "CTTESTATE'" & ", '" & "Comunicazioni trimestrali Liquidazioni IVA (testa)'" & ", 0, 'Business', 'S', 'N', 'N')"
+                         " VALUES (" & nMaxOrdine + 1 & ", '" & "CTTESTATE'" & ", '" & "Comunicazioni trimestrali Liquidazioni IVA (testa)'" & ", 0, 'Business', 'S', 'N', 'N')"
                 nExe = Execute(strSQL)
                 If nExe = 0 Then
                     strError = strError & oApp.Tr(Me, 131498740720437433, "Errore durante la creazione della tabella CTTESTATE" & vbCrLf & "(tabella creata correttamente, ma non aggiunta alla ORDERTBL).")
@@ -271,13 +270,13 @@ Public Class CLDCTGEST
                 strSQL = " select max(ot_order) as max from ordertbl "
                 rec = OpenRecordset(strSQL)
                 If rec.Rows.Count > 0 Then
-                    lCodUt = NTSCInt(rec.Rows(0)("max"))
+                    nMaxOrdine = NTSCInt(rec.Rows(0)("max"))
                 Else
                     strError = strError & oApp.Tr(Me, 131498740720437435, "Errore durante la creazione della tabella CTRIGHE" & vbCrLf & "(tabella creata correttamente, ma non aggiunta alla ORDERTBL).")
                     Return False
                 End If
                 strSQL = " INSERT INTO ordertbl (ot_order, ot_nometab, ot_descr, ot_instid, ot_sw, ot_perditta, ot_istmp, ot_aggiorna) " &
-                         " VALUES (" & lCodUt + 1 & ", '" & "CTRIGHE'" & ", '" & "Comunicazioni trimestrali Liquidazioni IVA (corpo)'" & ", 0, 'Business', 'S', 'N', 'N')"
+                         " VALUES (" & nMaxOrdine + 1 & ", '" & "CTRIGHE'" & ", '" & "Comunicazioni trimestrali Liquidazioni IVA (corpo)'" & ", 0, 'Business', 'S', 'N', 'N')"
                 nExe = Execute(strSQL)
                 If nExe = 0 Then
                     strError = strError & oApp.Tr(Me, 131498740720437436, "Errore durante la creazione della tabella CTRIGHE" & vbCrLf & "(tabella creata correttamente, ma non aggiunta alla ORDERTBL).")
@@ -375,7 +374,7 @@ Public Class CLDCTGEST
 
     Public Overridable Function Elabora(strDitta As String, nAnno As Integer, strPeriodicita As String, bIvaDiGruppo As Boolean, b1Trim As Boolean, b2trim As Boolean, b3trim As Boolean, b4trim As Boolean, ByRef dttOut As DataTable) As Boolean
         Dim strSQL As String
-        Dim strMeseX_Y_Z As String = ""
+        Dim strMesiTrimestre As String = ""
         Dim strMeseTrim As String = ""
 
         Try
@@ -387,13 +386,13 @@ Public Class CLDCTGEST
             ' Example: b2trim selects months 4, 5 and 6 for monthly rows and month 6 for quarterly
             ' rows.
             If b1Trim = True Then
-                strMeseX_Y_Z = "1,2,3" : strMeseTrim = "3"
+                strMesiTrimestre = "1,2,3" : strMeseTrim = "3"
             ElseIf b2trim = True Then
-                strMeseX_Y_Z = "4,5,6" : strMeseTrim = "6"
+                strMesiTrimestre = "4,5,6" : strMeseTrim = "6"
             ElseIf b3trim = True Then
-                strMeseX_Y_Z = "7,8,9" : strMeseTrim = "9"
+                strMesiTrimestre = "7,8,9" : strMeseTrim = "9"
             Else
-                strMeseX_Y_Z = "10,11,12" : strMeseTrim = "12"
+                strMesiTrimestre = "10,11,12" : strMeseTrim = "12"
             End If
 
             ' "E" accepts both monthly and quarterly rows of the quarter. Any other value adds no
@@ -401,11 +400,11 @@ Public Class CLDCTGEST
             Select Case strPeriodicita
                 Case "M"
                     strSQL = strSQL & " And tb_lpmentri = 'M'" &
-                                      " AND tb_lipemese in (" & strMeseX_Y_Z & ")"
+                                      " AND tb_lipemese in (" & strMesiTrimestre & ")"
                 Case "T"
                     strSQL = strSQL & " AND tb_lpmentri = 'T' AND tb_lipemese = " & strMeseTrim
                 Case "E"
-                    strSQL = strSQL & " and ((tb_lpmentri = 'M' and tb_lipemese in (" & strMeseX_Y_Z & "))" &
+                    strSQL = strSQL & " and ((tb_lpmentri = 'M' and tb_lipemese in (" & strMesiTrimestre & "))" &
                                       " or (tb_lpmentri = 'T' and tb_lipemese = " & strMeseTrim & "))"
             End Select
             strSQL = strSQL & "ORDER BY tb_lipemese, tb_lpmentri"
@@ -974,7 +973,6 @@ Public Class CLDCTGEST
     End Function
 
     Public Overridable Function GetVp2AttivitScorporo(strDitta As String, nAnno As Integer, nMese As Integer, strMentri As String, strDtini As String, strDtfin As String) As Decimal
-        Dim dTotVp2Scor As Decimal = 0
         Dim strsql As String = ""
         Dim dtr As New DataTable
         Dim dTotIvaDov As Decimal = 0
@@ -1007,7 +1005,6 @@ Public Class CLDCTGEST
             ' With nothing due, Exit Try jumps to Finally and the function ends without a Return,
             ' so it yields the Decimal default 0.
             If dTotIvaDov = 0 Then
-                dTotVp2Scor = 0
                 Exit Try
             End If
 
@@ -1286,7 +1283,6 @@ Public Class CLDCTGEST
     Public Overridable Function GetAutofatture(strDitta As String, nAnnoIva As Integer, strDatini As String, strDatfin As String, strMentri As String, bIncludiArt15 As Boolean, ByRef dttOut As DataTable) As Boolean
         Dim strsql As String = ""
         Dim bArt15 As Boolean = False
-        Dim strNumAcq As String = ""
         Dim strNumVend As String = ""
         Dim strNumCorr As String = ""
         Try
