@@ -1,4 +1,4 @@
-''' <summary>Jobs 3-5 and 7: open (by key and through the zoom), edit and save, row commands, delete, parameters.</summary>
+''' <summary>Open (by key and through the zoom), edit and save, row commands, delete, parameters.</summary>
 Public Class ApriTests
     Private ReadOnly amb As New Ambiente
     Private ReadOnly nProgr As Integer

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 10: the update check of the main window's first activation against the stand-in update
+''' The update check of the main window's first activation against the stand-in update
 ''' service (stubs/LiveUpdate, started here on a free port), Aggiorna and Documentazione.
 ''' </summary>
 Public Class LiveUpdateTests
@@ -105,7 +105,7 @@ Public Class LiveUpdateTests
     End Function
 End Class
 
-''' <summary>Job 11: Guida (toolbar) and F1 open the program's help, HelpFile relative to the settings file, once each.</summary>
+''' <summary>Guida (toolbar) and F1 open the program's help, HelpFile relative to the settings file, once each.</summary>
 Public Class GuidaTests
     <Fact>
     Public Sub GuidaAndF1OpenTheHelpFileOnceEach()

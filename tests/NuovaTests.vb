@@ -1,4 +1,4 @@
-''' <summary>Job 2: a new communication from the VAT settlements.</summary>
+''' <summary>A new communication from the VAT settlements.</summary>
 Public Class NuovaTests
     <Fact>
     Public Sub NuovoFromTheMainWindowFillsGridsAndSalvaStoresThem()

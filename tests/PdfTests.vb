@@ -1,7 +1,7 @@
 Imports PdfSharp.Pdf
 Imports PdfSharp.Pdf.IO
 
-''' <summary>Job 9: Genera PDF - the templates in RptDir filled in place and merged with PDFsharp.</summary>
+''' <summary>Genera PDF - the templates in RptDir filled in place and merged with PDFsharp.</summary>
 Public Class PdfTests
     Private Shared Function TestoPagina(ByVal p As PdfPage) As String
         Return System.Text.Encoding.ASCII.GetString(p.Contents.Elements.GetDictionary(0).Stream.UnfilteredValue)

@@ -1,4 +1,4 @@
-''' <summary>Job 1: the start, as the launcher opens the main window.</summary>
+''' <summary>The start, as the launcher opens the main window.</summary>
 Public Class StartTests
     <Fact>
     Public Sub FirstStartCreatesTablesSecondFindsThem()

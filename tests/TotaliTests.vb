@@ -1,4 +1,4 @@
-''' <summary>Job 6: Strumenti -> Stampa controllo totali (FRMCTSTOT) and Apri registrazione.</summary>
+''' <summary>Strumenti -> Stampa controllo totali (FRMCTSTOT) and Apri registrazione.</summary>
 Public Class TotaliTests
     Private Shared Function Apri(ByVal g As FRMCTGEST, ByVal amb As Ambiente) As FRMCTSTOT
         Dim fr As FRMCTSTOT = CType(g.NTSNewFormModal("FRMCTSTOT"), FRMCTSTOT)

@@ -1,7 +1,7 @@
 Imports System.IO.Compression
 Imports System.Xml
 
-''' <summary>Job 8: Genera XML - FRMCTFILE, GeneraXml (ID invio, overwrite question), the zip, the e-mail.</summary>
+''' <summary>Genera XML - FRMCTFILE, GeneraXml (ID invio, overwrite question), the zip, the e-mail.</summary>
 Public Class XmlTests
     Private Const IVP As String = "urn:www.agenziaentrate.gov.it:specificheTecniche:sco:ivp"
 
