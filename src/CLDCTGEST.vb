@@ -638,7 +638,7 @@ Public Class CLDCTGEST
 
     Public Overridable Function GetIdInvio(strDitta As String, ByRef strIdInvio As String) As Boolean
         Dim strsql As String = ""
-        Dim dtr As New DataTable
+        Dim dtb As New DataTable
 
         Try
             ' MAX on a text column compares strings, so the highest id is found only while all ids
@@ -647,9 +647,9 @@ Public Class CLDCTGEST
                      " FROM cttestate" &
                      " WHERE codditt = " & CStrSQL(strDitta)
 
-            dtr = OpenRecordset(strsql)
-            If dtr.Rows.Count > 0 AndAlso NTSCStr(dtr.Rows(0)("ID")).Trim <> "" Then
-                strIdInvio = NTSCStr(dtr.Rows(0)("ID"))
+            dtb = OpenRecordset(strsql)
+            If dtb.Rows.Count > 0 AndAlso NTSCStr(dtb.Rows(0)("ID")).Trim <> "" Then
+                strIdInvio = NTSCStr(dtb.Rows(0)("ID"))
             Else
                 strIdInvio = "00000"
             End If
@@ -683,7 +683,7 @@ Public Class CLDCTGEST
     ''' </summary>
     Public Overridable Function GetEstromiss(strDitta As String, nAnno As Integer, nMese As Integer, strLpmentri As String) As Decimal
         Dim strsql As String = ""
-        Dim dtr As New DataTable
+        Dim dtb As New DataTable
 
         Try
             strsql = " SELECT sum(es_importo) as xx_importo" &
@@ -694,19 +694,19 @@ Public Class CLDCTGEST
                      " and es_lpmentri = " & CStrSQL(strLpmentri) &
                      " and es_origestr = 'V' "
 
-            dtr = OpenRecordset(strsql)
+            dtb = OpenRecordset(strsql)
 
-            If dtr.Rows.Count = 0 Then
+            If dtb.Rows.Count = 0 Then
                 Return 0
             Else
-                Return NTSCDec(dtr.Rows(0)("xx_importo"))
+                Return NTSCDec(dtb.Rows(0)("xx_importo"))
             End If
 
         Catch Exc As Exception
             GestErr(Exc, Me)
         Finally
-            dtr.Clear()
-            dtr.Dispose()
+            dtb.Clear()
+            dtb.Dispose()
         End Try
     End Function
 
@@ -715,7 +715,7 @@ Public Class CLDCTGEST
     ''' </summary>
     Public Overridable Function EstromisDaMensATrim(strDitta As String, nAnno As Integer, nMese As Integer) As Decimal
         Dim strsql As String = ""
-        Dim dtr As New DataTable
+        Dim dtb As New DataTable
         Try
             strsql = " select sum(es_importo) as xx_importo" &
                      " from estromis " &
@@ -725,17 +725,17 @@ Public Class CLDCTGEST
                      " and es_lipemese = " & nMese &
                      " and es_origestr = 'M'"
 
-            dtr = OpenRecordset(strsql)
-            If dtr.Rows.Count > 0 Then
-                Return NTSCDec(dtr.Rows(0)("xx_importo"))
+            dtb = OpenRecordset(strsql)
+            If dtb.Rows.Count > 0 Then
+                Return NTSCDec(dtb.Rows(0)("xx_importo"))
             Else
                 Return 0
             End If
         Catch ex As Exception
             GestErr(ex, Me)
         Finally
-            dtr.Clear()
-            dtr.Dispose()
+            dtb.Clear()
+            dtb.Dispose()
         End Try
     End Function
 
@@ -826,7 +826,7 @@ Public Class CLDCTGEST
         Dim strsql As String = ""
         Dim strSQLWhere As String = ""
         Dim strSQLexpl As String = ""
-        Dim dtr As New DataTable
+        Dim dtb As New DataTable
         Dim strNumAcq As String = ""
         Dim strNumVend As String = ""
         Dim strNumCorr As String = ""
@@ -909,11 +909,11 @@ Public Class CLDCTGEST
                     ' caller supplied. VP2 is then added to it.
                     ds = OpenRecordset(strsql & strSQLexpl,, "VP3")
                 Else
-                    dtr = OpenRecordset(strsql & strSQLexpl)
-                    If dtr.Rows.Count > 0 Then
-                        dVp3 = NTSCDec(dtr.Rows(0)("xx_imponib"))
+                    dtb = OpenRecordset(strsql & strSQLexpl)
+                    If dtb.Rows.Count > 0 Then
+                        dVp3 = NTSCDec(dtb.Rows(0)("xx_imponib"))
                     End If
-                    dtr.Clear()
+                    dtb.Clear()
                 End If
             End If
 
@@ -955,11 +955,11 @@ Public Class CLDCTGEST
                     ds = OpenRecordset(strsql & strSQLWhere,, "VP2")
                 End If
             Else
-                dtr = OpenRecordset(strsql & strSQLWhere)
-                If dtr.Rows.Count > 0 Then
-                    dVp2 = NTSCDec(dtr.Rows(0)("xx_imponib"))
+                dtb = OpenRecordset(strsql & strSQLWhere)
+                If dtb.Rows.Count > 0 Then
+                    dVp2 = NTSCDec(dtb.Rows(0)("xx_imponib"))
                 End If
-                dtr.Clear()
+                dtb.Clear()
             End If
 
             Return True
@@ -967,14 +967,14 @@ Public Class CLDCTGEST
             GestErr(Exc, Me)
             Return False
         Finally
-            dtr.Clear()
-            dtr.Dispose()
+            dtb.Clear()
+            dtb.Dispose()
         End Try
     End Function
 
     Public Overridable Function GetVp2AttivitScorporo(strDitta As String, nAnno As Integer, nMese As Integer, strMentri As String, strDtini As String, strDtfin As String) As Decimal
         Dim strsql As String = ""
-        Dim dtr As New DataTable
+        Dim dtb As New DataTable
         Dim dTotIvaDov As Decimal = 0
         Dim strNumVend As String = ""
         Dim strNumAcq As String = ""
@@ -999,8 +999,8 @@ Public Class CLDCTGEST
                          " AND tablipe.tb_lpmentri = " & CStrSQL(strMentri) &
                          " AND (tabatti.tb_ventilcorr <> 'N' OR tabatti.tb_74ter <> 'N' OR tabatti.tb_beniusat <> 'N')" &
                          " AND tablipe.tb_lipecodatti > 0"
-            dtr = OpenRecordset(strsql)
-            If dtr.Rows.Count > 0 Then dTotIvaDov = NTSCDec(dtr.Rows(0)("xx_totivadov"))
+            dtb = OpenRecordset(strsql)
+            If dtb.Rows.Count > 0 Then dTotIvaDov = NTSCDec(dtb.Rows(0)("xx_totivadov"))
 
             ' With nothing due, Exit Try jumps to Finally and the function ends without a Return,
             ' so it yields the Decimal default 0.
@@ -1042,11 +1042,11 @@ Public Class CLDCTGEST
                     End If
                 Next
             End If
-            dtr = OpenRecordset(strsql)
-            If dtr.Rows.Count > 0 Then
+            dtb = OpenRecordset(strsql)
+            If dtb.Rows.Count > 0 Then
                 ' Subtracting a negated sum adds the sum. With 1000 due and a ledger sum of -800,
                 ' the running total becomes 200.
-                dTotIvaDov -= NTSCDec(dtr.Rows(0)("xx_ivadamoviva")) * -1
+                dTotIvaDov -= NTSCDec(dtb.Rows(0)("xx_ivadamoviva")) * -1
             End If
 
             'Condizione tb_tipmov <> 'P' per non prendere in considerazione le fatture periodiche
@@ -1073,9 +1073,9 @@ Public Class CLDCTGEST
             If strNumAcq.Trim <> "" Then
                 strsql = strsql & " AND mi_nregiva not in (" & strNumAcq.Replace(";", ",") & ")"
             End If
-            dtr = OpenRecordset(strsql)
-            If dtr.Rows.Count > 0 Then
-                dTotIvaDov -= NTSCDec(dtr.Rows(0)("xx_ivadamoviva")) * -1
+            dtb = OpenRecordset(strsql)
+            If dtb.Rows.Count > 0 Then
+                dTotIvaDov -= NTSCDec(dtb.Rows(0)("xx_ivadamoviva")) * -1
             End If
 
             Return dTotIvaDov
@@ -1083,7 +1083,7 @@ Public Class CLDCTGEST
         Catch Exc As Exception
             GestErr(Exc, Me)
         Finally
-            dtr.Clear()
+            dtb.Clear()
         End Try
     End Function
 
@@ -1170,7 +1170,7 @@ Public Class CLDCTGEST
     ''' </summary>
     Public Overridable Function GetVp2Vp3(strDitta As String, nAnnoIva As Integer, strDatini As String, strDatfin As String, strMentri As String, ByRef dVp2 As Decimal, ByRef dVp3 As Decimal, bIncludiArt15 As Boolean) As Boolean
         Dim strsql As String = ""
-        Dim dtr As New DataTable
+        Dim dtb As New DataTable
         Dim bArt15 As Boolean = False
         Dim strNumAcq As String = ""
         Dim strNumVend As String = ""
@@ -1191,8 +1191,8 @@ Public Class CLDCTGEST
             If bIncludiArt15 = True Then
                 strsql = " select sys.columns.* from sys.objects inner join sys.columns ON sys.objects.object_id = sys.columns.object_id " &
                          " WHERE sys.objects.name = 'tabciva' and sys.columns.name = 'tb_art15'"
-                dtr = OpenRecordset(strsql)
-                If dtr.Rows.Count > 0 Then
+                dtb = OpenRecordset(strsql)
+                If dtb.Rows.Count > 0 Then
                     bArt15 = True
                 End If
             End If
@@ -1219,11 +1219,11 @@ Public Class CLDCTGEST
             Else
                 strsql = strsql & " AND tabciva.tb_tipiva <= 3 " 'No Art15
             End If
-            dtr = OpenRecordset(strsql)
-            If dtr.Rows.Count > 0 Then
-                dVp3 = NTSCDec(dtr.Rows(0)("xx_imponib"))
+            dtb = OpenRecordset(strsql)
+            If dtb.Rows.Count > 0 Then
+                dVp3 = NTSCDec(dtb.Rows(0)("xx_imponib"))
             End If
-            dtr.Clear()
+            dtb.Clear()
 
             'VP2
             strsql = strsql.Replace("AND mi_tregiva = 'A'", "AND mi_tregiva IN ('V', 'C') AND tabcauc.tb_tipreg2 = ' '")
@@ -1251,18 +1251,18 @@ Public Class CLDCTGEST
                 ' does not gain type 8.
                 strsql = strsql.Replace("AND tabciva.tb_tipiva <= 3 ", "AND (tabciva.tb_tipiva <= 3 OR tabciva.tb_tipiva = 8)")
             End If
-            dtr = OpenRecordset(strsql)
-            If dtr.Rows.Count > 0 Then
+            dtb = OpenRecordset(strsql)
+            If dtb.Rows.Count > 0 Then
                 ' This overload flips the VP2 sign. The 14-argument overload returns the raw sum.
-                dVp2 = NTSCDec(dtr.Rows(0)("xx_imponib")) * -1
+                dVp2 = NTSCDec(dtb.Rows(0)("xx_imponib")) * -1
             End If
-            dtr.Clear()
+            dtb.Clear()
 
             Return True
         Catch Exc As Exception
             GestErr(Exc, Me)
         Finally
-            dtr.Clear()
+            dtb.Clear()
         End Try
     End Function
     <Obsolete>

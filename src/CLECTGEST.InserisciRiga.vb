@@ -118,7 +118,7 @@ Partial Public Class CLECTGEST
         Dim dtbAnazi As New DataTable
         Dim nIvaVersataGruppo As Decimal = 0
         Dim nIvaAcreditataGruppo As Decimal = 0
-        Dim ndb As Decimal = 0
+        Dim nDif As Decimal = 0
         Dim nEstromImposte As Decimal
         Dim dtbAppoggio As New DataTable
 
@@ -208,14 +208,14 @@ Partial Public Class CLECTGEST
                 End If
 
                 ' Worked example: 870 - 1200 = -330 gives ctr_ivadovuta 0 and ctr_ivacred 330.
-                ndb = NTSCDec(.Item("ctr_ivaesig")) - NTSCDec(.Item("ctr_ivadetr"))
-                Select Case ndb
+                nDif = NTSCDec(.Item("ctr_ivaesig")) - NTSCDec(.Item("ctr_ivadetr"))
+                Select Case nDif
                     Case Is > 0
-                        .Item("ctr_ivadovuta") = ndb
+                        .Item("ctr_ivadovuta") = nDif
                         .Item("ctr_ivacred") = 0
                     Case Is < 0
                         .Item("ctr_ivadovuta") = 0
-                        .Item("ctr_ivacred") = ndb * (-1)
+                        .Item("ctr_ivacred") = nDif * (-1)
                     Case 0
                         .Item("ctr_ivadovuta") = 0
                         .Item("ctr_ivacred") = 0

@@ -232,13 +232,13 @@ Partial Public Class CLECTGEST
             ' change.
             If ((NTSCDec(oRigaRif.Item("ctr_credprec")) <> 0) And (NTSCInt(oRigaRif.Item("ctr_mese")) = 1)) Then
 
-               Dim nRisp As NTSEventArgs
+               Dim oRisp As NTSEventArgs
 
-               nRisp = New NTSEventArgs("MSG_YESNO", oApp.Tr(Me, 131366476701973838, "Non è possibile indicare il credito precedente se il mese = 1." & vbCrLf &
+               oRisp = New NTSEventArgs("MSG_YESNO", oApp.Tr(Me, 131366476701973838, "Non è possibile indicare il credito precedente se il mese = 1." & vbCrLf &
                                                          "Si desidera sommare l'importo nel credito dell'anno precedente?"))
-               MyBase.ThrowRemoteEvent(nRisp)
+               MyBase.ThrowRemoteEvent(oRisp)
 
-               If nRisp.RetValue = "YES" Then
+               If oRisp.RetValue = "YES" Then
 
                   ' This must run before the credit is cleared below; otherwise 0 would be added.
                   ' Example: a prior-year credit of 300 plus a previous credit of 50 gives 350.
