@@ -324,7 +324,7 @@ Partial Public Class CLECTGEST
         Catch ex As Exception
             GestErr(ex, Me, "")
         Finally
-            ' This also runs after every early Return, so the lookup tables are released whichever
+            ' This also runs after every early Return, so the lookup table is released whichever
             ' rule fails.
             If Not odtbAziende Is Nothing Then
                 odtbAziende.Clear()
